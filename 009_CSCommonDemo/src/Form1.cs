@@ -1,7 +1,7 @@
 using System;
 using System.Drawing;
 using System.Windows.Forms;
-using CalibCs.CommonCTLCS;         // CommonCTLCS.dllを使用する宣言
+using static CalibCs.CommonCTLCS;         // CommonCTLCS.dllを使用する宣言
 
 namespace CSCommonDemo
 {

@@ -2,7 +2,7 @@ using System;
 using System.Drawing;
 using System.Windows.Forms;
 
-using CalibCs.ClbSysCs;
+using static CalibCs.ClbSysCs;
 
 namespace CSSysLibDemo
 {

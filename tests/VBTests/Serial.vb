@@ -1,0 +1,2 @@
+' Every test shares one stand-in device, so tests do not run in parallel.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
