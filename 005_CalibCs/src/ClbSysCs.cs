@@ -1027,7 +1027,7 @@ namespace CalibCs
 
 			[System.Runtime.InteropServices.DllImport("DirectClb.dll")]
 			//装置IDを取得する
-			public static extern bool CLBGetDeviceIDCode( char[] pdwDevID);
+			public static extern bool CLBGetDeviceIDCode( [Out] char[] pdwDevID);
 
 			[System.Runtime.InteropServices.DllImport("DirectClb.dll")]
 			//ユーザタグのユーザIDを取得する

@@ -87,7 +87,7 @@ namespace ClbSysVB
 			[DllImport("DirectClb", CharSet=CharSet.Ansi, ExactSpelling=true, SetLastError=true)]
 			public extern static bool CLBGetCPUMode(ref int pdwMode);
 			[DllImport("DirectClb", CharSet=CharSet.Ansi, ExactSpelling=true, SetLastError=true)]
-			public extern static bool CLBGetDeviceIDCode(char[] pdwDevID);
+			public extern static bool CLBGetDeviceIDCode([Out] char[] pdwDevID);
 			[DllImport("DirectClb", CharSet=CharSet.Ansi, ExactSpelling=true, SetLastError=true)]
 			public extern static bool CLBGetUserIDCode(ref short pdwUserID);
 			[DllImport("DirectClb", CharSet=CharSet.Ansi, ExactSpelling=true, SetLastError=true)]
