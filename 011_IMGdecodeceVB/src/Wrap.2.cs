@@ -86,7 +86,7 @@ namespace IMGdecodeceVB
                 /// maps to one native byte.
                 /// </summary>
                 [DllImport("IMGdecodece", CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
-                public static extern int IMGWaitForDecode(int dwTime, char[] ptcMessage, ref char ptcCodeID, ref char ptcAimID, ref char ptcSymModifier, ref int pLength, IntPtr fpCallBack); /*OUT PAyload, OUT Symbology Identifier*/
+                public static extern int IMGWaitForDecode(int dwTime, [Out] char[] ptcMessage, ref char ptcCodeID, ref char ptcAimID, ref char ptcSymModifier, ref int pLength, IntPtr fpCallBack); /*OUT PAyload, OUT Symbology Identifier*/
                 /// <summary>
                 /// This version fills a byte array, so the payload bytes arrive without any
                 /// character conversion.

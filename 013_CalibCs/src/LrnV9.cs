@@ -12,7 +12,7 @@ public class TDdecodeCe
 {
 	#region ErrorMessage
 	[DllImport("IMGdecodece.dll")]
-	public static extern int TDGetErrorMessage(char[] ptcErrorMsg, int nError);
+	public static extern int TDGetErrorMessage([Out] char[] ptcErrorMsg, int nError);
 	#endregion
 
 	#region Connection
@@ -24,7 +24,7 @@ public class TDdecodeCe
 
 	#region API Revision
 	[DllImport("IMGdecodece.dll")]
-	public static extern int TDGetAPIRevision(char[] ptcRev);
+	public static extern int TDGetAPIRevision([Out] char[] ptcRev);
 	#endregion
 
 	#region Illumination
@@ -118,7 +118,7 @@ public class TDdecodeCe
 	/// be read and written.
 	/// </summary>
 	[DllImport("IMGdecodece.dll")]
-	public static extern int TDGetMessage(char[] ptcMessage, char[] ptcCodeID, char[] ptcAIMID, char[] ptcSymModifier, ref ushort pnLength);
+	public static extern int TDGetMessage([Out] char[] ptcMessage, [Out] char[] ptcCodeID, [Out] char[] ptcAIMID, [Out] char[] ptcSymModifier, ref ushort pnLength);
 
 	[DllImport("IMGdecodece.dll")]
 	public static extern int TDGetPrintWeight(SetupType_t SetupType, ref ushort pnPrintWeight);
@@ -135,7 +135,7 @@ public class TDdecodeCe
 	/// pointer.
 	/// </summary>
 	[DllImport("IMGdecodece.dll")]
-	public static extern int TDWaitForDecode(uint dwTime, char[] ptcMessage, ref char ptcCodeID, ref char ptcAimId, ref char ptcSymModifier, ref ushort pnLength, IntPtr fpCallBack);
+	public static extern int TDWaitForDecode(uint dwTime, [Out] char[] ptcMessage, ref char ptcCodeID, ref char ptcAimId, ref char ptcSymModifier, ref ushort pnLength, IntPtr fpCallBack);
 
 	[DllImport("IMGdecodece.dll")]
 	public static extern int TDGetDecodeMode(ref ushort wMode, ref ushort wNum, ref char tcSeparator);
@@ -245,7 +245,7 @@ public class TDdecodeCe
 	public static extern int TDGetSetupMSI(SetupType_t SetupType, ref int pbEnabled, ref ushort pbMinLength, ref ushort pbMaxLength, ref int pbXmitCheckChar);
 
 	[DllImport("IMGdecodece.dll")]
-	public static extern int TDGetSetupOCR(SetupType_t SetupType, ref OCRMode_t pnFont, char[] ptcTemplate, char[] ptcGroupG, char[] ptcGroupH, char[] ptcCheckChar, ref OCRDirection_t pnDirection);
+	public static extern int TDGetSetupOCR(SetupType_t SetupType, ref OCRMode_t pnFont, [Out] char[] ptcTemplate, [Out] char[] ptcGroupG, [Out] char[] ptcGroupH, [Out] char[] ptcCheckChar, ref OCRDirection_t pnDirection);
 
 	[DllImport("IMGdecodece.dll")]
 	public static extern int TDGetSetupPDF417(SetupType_t SetupType, ref int pbEnabled, ref ushort pbMinLength, ref ushort pbMaxLength);

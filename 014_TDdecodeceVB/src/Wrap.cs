@@ -426,12 +426,12 @@ public class Wrap
 		[DllImport("IMGdecodece",
 		CharSet=CharSet.Ansi, ExactSpelling=true,
 		SetLastError=true)]
-		public static extern int TDGetAPIRevision( char[] pszRev);
+		public static extern int TDGetAPIRevision( [Out] char[] pszRev);
 
 		[DllImport("IMGdecodece",
 		CharSet=CharSet.Ansi, ExactSpelling=true,
 		SetLastError=true)]
-		public static extern int TDGetErrorMessage(char[] pszErrorMsg, int nError);
+		public static extern int TDGetErrorMessage([Out] char[] pszErrorMsg, int nError);
 
 		[DllImport("IMGdecodece",
 		CharSet=CharSet.Ansi, ExactSpelling=true,
@@ -487,7 +487,7 @@ public class Wrap
 		CharSet=CharSet.Ansi, ExactSpelling=true,
 		SetLastError=true)]
 		public static extern int TDWaitForDecode(int dwTime,
-		       char[] ptcMessage, ref char ptcCodeID, ref char ptcAimID,
+		       [Out] char[] ptcMessage, ref char ptcCodeID, ref char ptcAimID,
 		       ref char ptcSymModifier, ref short pnLength, IntPtr fpCallBack);
 
 		[DllImport("IMGdecodece",
@@ -682,7 +682,7 @@ public class Wrap
 		CharSet=CharSet.Ansi, ExactSpelling=true,
 		SetLastError=true)]
 		public static extern int TDGetSetupOCR(SetupType_t SetupType, ref OCRMode_t nFont,
-		        char[] pszTemplate, char[] pszGroupG, char[] pszGroupH, char[] pszCheckChar,
+		        [Out] char[] pszTemplate, [Out] char[] pszGroupG, [Out] char[] pszGroupH, [Out] char[] pszCheckChar,
 		        ref OCRDirection_t p6);
 
 		[DllImport("IMGdecodece",
