@@ -40,7 +40,7 @@ Public Class frmDispImage
         ' The designer's placeholder image is released before it is replaced. A missing or
         ' unreadable file makes the Bitmap constructor throw.
         Me.pbImage.Image.Dispose()
-        img = New Bitmap(Me.m_sImgFPath)
+        img = New Bitmap(Me.m_sImgFPath.Replace("\"c, System.IO.Path.DirectorySeparatorChar))
         Me.pbImage.Image = img
         Me.btnBack.Focus()
     End Sub

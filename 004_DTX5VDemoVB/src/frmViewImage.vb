@@ -82,13 +82,13 @@ Public Class frmViewImage
         End If
         '***Display all image file
         For Each sFPath In Directory.GetFiles(sPROJFOLDERPATH, "*.jpg")
-            ' GetFiles returns full paths, and only the part after the last backslash is shown.
+            ' GetFiles returns full paths, and only the part after the last (back)slash is shown.
             ' For example, "\Program Files\DTX5VDemoVB\a.jpg" is listed as "a.jpg".
             iStrPos = 0
             sShortFName = ""
 
 
-            iStrPos = sFPath.LastIndexOf("\")
+            iStrPos = sFPath.LastIndexOfAny(New Char() {"\"c, "/"c})
             sShortFName = sFPath.Substring(iStrPos + 1)
 
             Me.lbSelImage.Items.Add(sShortFName)

@@ -68,6 +68,7 @@ Module modCommon
     ''' reordering the fields breaks it. Because this is a class, it is passed as a reference, which
     ''' lets the native call write the four fields.
     ''' </summary>
+    <StructLayout(LayoutKind.Sequential)> _
     Public Class ProcessInfo
         Public hProcess As System.IntPtr
         Public hThread As System.IntPtr
