@@ -3,18 +3,16 @@
  * CommonCTLVB and CommonCTLCS. What the box and the cursor show goes to stderr.
  * Settings:
  *   DEVICE_MSGBOX_ANSWERS  the buttons the user presses, as CTL_I_ codes in order (e.g. "102,103");
- *                          each box takes the next one; a changed value starts its list anew.
- *                          When it is empty or used up, a box answers with the first button of its
- *                          type (OK 100, CANCEL 101, YES 102, RETRY 105).
+ *                          each box takes the first one and leaves the rest in the setting, so a
+ *                          newly set list always starts from its beginning. When it is empty or
+ *                          used up, a box answers with the first button of its type (OK 100,
+ *                          CANCEL 101, YES 102, RETRY 105).
  *   DEVICE_FILE_PICK       the path the user picks in the file dialog; unset or empty: cancelled.
  */
 #include <stdint.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
-
-static char answers[1024];
-static const char *next_answer;
 
 /* The first button of each CTL_M_ type (index = type, 1 to 16); a type without buttons gives OK. */
 static const int first_button[17] = { 100, 100, 101, 102, 102, 105, 101, 100, 100, 100, 100,
@@ -31,15 +29,11 @@ int CTLMessageBox(intptr_t hWnd, const char *text, const char *caption, int type
 {
 	const char *set = getenv("DEVICE_MSGBOX_ANSWERS");
 	int buttons = type & 0xff, answer = 0;
-	if (!set) set = "";
-	if (strcmp(set, answers) != 0) {
-		snprintf(answers, sizeof answers, "%s", set);
-		next_answer = answers;
-	}
-	if (next_answer && *next_answer) {
-		char *end;
-		answer = (int)strtol(next_answer, &end, 10);
-		next_answer = *end ? end + 1 : end;
+	if (set && *set) {
+		char *end, rest[1024];
+		answer = (int)strtol(set, &end, 10);
+		snprintf(rest, sizeof rest, "%s", *end ? end + 1 : end);
+		setenv("DEVICE_MSGBOX_ANSWERS", rest, 1);
 	}
 	if (!answer) answer = buttons <= 16 ? first_button[buttons] : 100;
 	fputs("[CommonCTL] MessageBox \"", stderr);

@@ -1,0 +1,112 @@
+using System;
+using System.IO;
+using System.Reflection;
+using System.Runtime.InteropServices;
+using System.Windows.Forms;
+using Xunit;
+using VB = CommonCTLVB;
+using CS = CalibCs.CommonCTLCS;
+
+/// <summary>CommonCTLVB and CommonCTLCS on the stand-in CommonCTL, and CSCommonDemo's form.</summary>
+public class CommonCTLTests : IDisposable
+{
+    public CommonCTLTests()
+    {
+        // CommonCTLCS shows a modal box when a call fails: make a missing export fail here instead.
+        Marshal.PrelinkAll(typeof(CS.Api).GetNestedType("dllApi", BindingFlags.NonPublic));
+    }
+
+    public void Dispose()
+    {
+        Environment.SetEnvironmentVariable("DEVICE_MSGBOX_ANSWERS", null);
+        Environment.SetEnvironmentVariable("DEVICE_FILE_PICK", null);
+    }
+
+    /// <summary>What native code writes to stderr while the action runs.</summary>
+    static string NativeStderr(Action action)
+    {
+        string path = Path.GetTempFileName();
+        int saved = dup(2), fd = open(path, 0x241, 0x1a4);   // O_WRONLY | O_CREAT | O_TRUNC, 0644
+        dup2(fd, 2);
+        close(fd);
+        try { action(); }
+        finally { dup2(saved, 2); close(saved); }
+        string text = File.ReadAllText(path);
+        File.Delete(path);
+        return text;
+    }
+    [DllImport("libc")] static extern int dup(int fd);
+    [DllImport("libc")] static extern int dup2(int fd, int fd2);
+    [DllImport("libc")] static extern int close(int fd);
+    [DllImport("libc")] static extern int open(string path, int flags, int mode);
+
+    static void Call(object form, string handler, EventArgs e)
+    {
+        form.GetType().GetMethod(handler, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { form, e });
+    }
+
+    [Fact]
+    public void MessageBox_BothLibrariesReturnTheButtonPressed()
+    {
+        Environment.SetEnvironmentVariable("DEVICE_MSGBOX_ANSWERS", "103,101,105,104");
+        Assert.Equal(VB.Def.CTL_I_NO, VB.Api.CTLMessageBox(IntPtr.Zero, "Save?", "T", VB.Def.CTL_M_YESNO));
+        Assert.Equal(VB.Def.CTL_I_CANCEL, VB.Api.CTLMessageBox(0, "Save?", "T", VB.Def.CTL_M_YESNOCANCEL));
+        Assert.Equal(CS.Def.CTL_I_RETRY, CS.Api.CTLMessageBox(IntPtr.Zero, "Again?", "T", CS.Def.CTL_M_RETRYCANCEL));
+        Assert.Equal(CS.Def.CTL_I_CONTINUE, CS.Api.CTLMessageBox(0, "Go on?", "T", CS.Def.CTL_M_CANCELTRYCONTINUE));
+    }
+
+    [Fact]
+    public void FileDialog_TrueWhenAFileIsPicked_FalseWhenCancelled()
+    {
+        string buffer = new string(' ', 260);
+        Environment.SetEnvironmentVariable("DEVICE_FILE_PICK", @"\Program Files\DTX5VDemoVB\a.jpg");
+        Assert.True(VB.Api.CTLFileDialogControl(IntPtr.Zero, IntPtr.Zero, @"\Program Files", VB.Def.CTL_FD_FILEOPEN, buffer, "*.jpg"));
+        Assert.True(CS.Api.CTLFileDialogControl(IntPtr.Zero, IntPtr.Zero, @"\Program Files", CS.Def.CTL_FD_FILEOPEN, buffer, IntPtr.Zero));
+        Environment.SetEnvironmentVariable("DEVICE_FILE_PICK", null);
+        Assert.False(VB.Api.CTLFileDialogControl(IntPtr.Zero, IntPtr.Zero, @"\Program Files", VB.Def.CTL_FD_FILEOPEN, buffer, IntPtr.Zero));
+        Assert.False(CS.Api.CTLFileDialogControl(IntPtr.Zero, IntPtr.Zero, @"\Program Files", CS.Def.CTL_FD_FILEOPEN, buffer, "*.jpg"));
+    }
+
+    [Fact]
+    public void WaitCursor_BothLibrariesShowAndHideIt()
+    {
+        string err = NativeStderr(() =>
+        {
+            VB.Api.CTLDispWaitCursor();
+            VB.Api.CTLUndispWaitCursor();
+            CS.Api.CTLDispWaitCursor();
+            CS.Api.CTLUndispWaitCursor();
+        });
+        string shown = "[CommonCTL] wait cursor shown\n", hidden = "[CommonCTL] wait cursor hidden\n";
+        Assert.Equal(shown + hidden + shown + hidden, err);
+    }
+
+    [Fact]
+    public void CSCommonDemo_YesNoCancel_ShowsTheBoxAndTakesTheAnswer()
+    {
+        using (var form = new CSCommonDemo.Form1())
+        {
+            form.Show();
+            Environment.SetEnvironmentVariable("DEVICE_MSGBOX_ANSWERS", "101");
+            string err = NativeStderr(() => Call(form, "btn_YNCancel_Click", EventArgs.Empty));
+            Assert.Equal("[CommonCTL] MessageBox \"DT-X5 Demo\": \"YesNoCancel BOX\" (type 3) -> 101\n", err);
+            Assert.True(form.Visible);
+        }
+    }
+
+    [Fact]
+    public void CSCommonDemo_ExitAndDelete_CloseTheWindow()
+    {
+        var delete = new KeyEventArgs(Keys.Delete);
+        foreach (var (handler, e) in new (string, EventArgs)[] {
+            ("btn_Exit_Click", EventArgs.Empty), ("btn_Exit_KeyDown", delete),
+            ("btn_YNCancel_KeyDown", delete), ("Form1_KeyDown", delete) })
+        {
+            var form = new CSCommonDemo.Form1();
+            form.Show();
+            Call(form, handler, e);
+            Assert.True(form.IsDisposed, handler);
+            Assert.Equal(DialogResult.OK, form.DialogResult);
+        }
+    }
+}
