@@ -89,10 +89,13 @@ static unsigned now_ms(void)
 static int take_code(void)
 {
 	const char *path = getenv("DEVICE_IMG_BARCODES");
-	char line[sizeof lmsg + 6], rest[65536] = "";
+	char line[sizeof lmsg + 6];
 	FILE *f = path ? fopen(path, "r") : NULL;
 	int got = 0;
 	if (!f) return 0;
+	fseek(f, 0, SEEK_END);
+	char *rest = malloc(ftell(f) + 1);
+	rewind(f);
 	while (!got && fgets(line, sizeof line, f)) {
 		line[strcspn(line, "\r\n")] = 0;
 		if (strlen(line) < 6) continue;
@@ -101,9 +104,10 @@ static int take_code(void)
 		llen = strlen(lmsg);
 		got = 1;
 	}
-	size_t n = fread(rest, 1, sizeof rest - 1, f);
+	size_t n = fread(rest, 1, 1 << 30, f);
 	fclose(f);
 	if (got && (f = fopen(path, "w"))) { fwrite(rest, 1, n, f); fclose(f); }
+	free(rest);
 	return got;
 }
 

@@ -46,6 +46,12 @@ static partial class Program
             f.Write(img, 0, size);
         }
         Console.WriteLine("IMGGetImage: " + r + " " + size + " bytes, saved " + pgm);
+        byte[] frame = new byte[img.Length];
+        int fsize = frame.Length;
+        Wrap.Api.IMGStartStream(80, 40, 400, 280, 1, (int)Wrap.Def.ImageFormat.IMAGE_256MONO);
+        r = Wrap.Api.IMGGetStreamData(frame, ref fsize);
+        Wrap.Api.IMGStopStream();
+        Console.WriteLine("IMGGetStreamData: " + r + " " + fsize + " bytes, same as the IMGGetImage window: " + (fsize == size && frame[4321] == img[4321]));
         r = Wrap.Api.IMGCaptureSign(img, 0, 100, 50, 16, 8, 0, (int)Wrap.Def.FileFormat_t.FF_RAW_BINARY);
         Console.WriteLine("IMGCaptureSign 16x8 binary: " + r + ", first row " + img[0].ToString("X2") + img[1].ToString("X2"));
 

@@ -39,6 +39,7 @@ static partial class Program
         byte[] img = new byte[cols * rows];
         uint size = (uint)img.Length;
         int res = TDdecodeCe.TDGetImage(img, ref size, 100, 200, 440, 300, 1, 8, FileFormat_t.FF_RAW_GRAY, 255, 1, 0, false, IntPtr.Zero);
+        byte[] img2 = (byte[])img.Clone();
         string bmp = Path.Combine(dir, "window.bmp");
         Console.WriteLine("imager " + cols + "x" + rows + "x" + bits + ", TDGetImage: " + (Result_t)res + " " + size + " bytes, TDMakeImageFile: "
             + (Result_t)TDdecodeCe.TDMakeImageFile(bmp, img, size, 240, 200, 0) + " " + bmp);
@@ -48,6 +49,18 @@ static partial class Program
         TDdecodeCe.TDGetLastImageSize(ref cols, ref rows, ref bytes);
         while (TDdecodeCe.TDGetImageData(1000, img, ref got) == 0 && got > 0) total += got;
         Console.WriteLine("TDStartIntellImgXfer: " + cols + "x" + rows + ", " + bytes + " bytes, read back in pieces " + total);
+        RECT sr = new RECT { left = 200, top = 100, right = 440, bottom = 300 };
+        byte[] frame = new byte[img.Length];
+        uint fsize = (uint)frame.Length;
+        TDdecodeCe.TDImageStreamInit(1, ref sr, 0);
+        TDdecodeCe.TDImageStreamStart();
+        int fr = TDdecodeCe.TDImageStreamRead(frame, ref fsize);
+        TDdecodeCe.TDImageStreamStop();
+        Console.WriteLine("TDImageStreamRead: " + (Result_t)fr + " " + fsize + " bytes, same as the TDGetImage window: " + (fsize == size && frame[1234] == img2[1234]));
+        ImagerSetup_t acq = new ImagerSetup_t();
+        Console.Write("TDAcquireImage: " + (Result_t)TDdecodeCe.TDAcquireImage(ref acq));
+        TDdecodeCe.TDGetLastImageSize(ref cols, ref rows, ref bytes);
+        Console.WriteLine(", last image " + cols + "x" + rows + " " + bytes + " bytes");
 
         // a symbology setup, set then read back, current and default
         TDdecodeCe.TDSetupCode39(true, false, true, false, true, 2, 40);
