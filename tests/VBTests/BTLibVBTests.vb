@@ -143,6 +143,7 @@ Public Class BTLibVBTests
         Assert.Equal(0, Api.BTLib_SearchDeviceInfo(IntPtr.Zero, n, IntPtr.Zero))
         Assert.Equal(2, n)
         Dim all() As BTST_DEVICEINFO = {New BTST_DEVICEINFO(), New BTST_DEVICEINFO()}
+        n = 2
         Assert.Equal(0, Api.BTLib_SearchDeviceInfo(all, n, IntPtr.Zero))
         Assert.Equal({Line(devs(0)), Line(devs(1))}, {Line(all(0)), Line(all(1))})
         Dim one() As BTST_DEVICEINFO = {New BTST_DEVICEINFO()}

@@ -25,6 +25,8 @@ Public Class BTPrintTests
             Return BTLibVBTests.Stderr(Sub() form.btnBTPrint.PerformClick())
         Finally
             form.Close()
+            Environment.SetEnvironmentVariable("DEVICE_MSGBOX_ANSWERS", Nothing)
+            Environment.SetEnvironmentVariable("DEVICE_COM_DIR", Nothing)
         End Try
     End Function
 
