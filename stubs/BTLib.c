@@ -3,7 +3,7 @@
  * Every call returns 0 for success, -1 for failure; every call but BTLib_Initialize needs the radio
  * open. Records travel as the wrappers' byte buffers: names and addresses are little-endian UTF-16,
  * a device record is 220 bytes plus 2 per UUID. What the radio does (open, close, bind a port,
- * pair, register) goes to stderr.
+ * pair with the pass key last set, register) goes to stderr.
  * Settings:
  *   DEVICE_BT_DEVICES  file of the devices in radio range, one a line:
  *                      name,address[,major,minor,service[,uuid...]] (numbers as in C: 0x1101)
@@ -37,6 +37,7 @@ static int nregs;
 static struct dev def;
 static char def_port[32];
 static int has_def;
+static char pass_key[64];
 
 static int record_size(void)
 {
@@ -76,13 +77,13 @@ static void put_text(const uint16_t *field, int n)
 		fputc(field[i] < 128 ? field[i] : '?', stderr);
 }
 
-static void log_dev(const char *what, const struct dev *d, const char *port)
+static void log_dev(const char *what, const struct dev *d, const char *port, const char *tail)
 {
 	fprintf(stderr, "BTLib: %s ", what);
 	put_text(d->name, NAME_LEN);
 	fputs(" (", stderr);
 	put_text(d->addr, ADDR_LEN);
-	fprintf(stderr, ")%s%s\n", port ? " on " : "", port ? port : "");
+	fprintf(stderr, ")%s%s%s\n", port ? " on " : "", port ? port : "", tail);
 }
 
 /* The devices in range now, from DEVICE_BT_DEVICES; returns how many. */
@@ -222,7 +223,7 @@ int BTLib_GetServiceInfo(unsigned char *buf)
 }
 
 /* Binds (or, with no record, frees) a port: the device must be in range. */
-static int use_device(const char *what, const unsigned char *buf, const char *port)
+static int use_device(const char *what, const unsigned char *buf, const char *port, const char *tail)
 {
 	struct dev rec, devs[MAX_DEVS];
 	const struct dev *d;
@@ -235,25 +236,28 @@ static int use_device(const char *what, const unsigned char *buf, const char *po
 	get_rec(&rec, buf);
 	if (!(d = find_in_range(&rec, devs)))
 		return -1;
-	log_dev(what, d, port);
+	log_dev(what, d, port, tail);
 	return 0;
 }
 
 int BTLib_SelectDevice(const unsigned char *buf, const char *port)
 {
-	return use_device("select", buf, port);
+	return use_device("select", buf, port, "");
 }
 
+/* Pairs with the pass key last set. */
 int BTLib_TrustDevice(const unsigned char *buf, const char *port)
 {
-	return use_device("trust", buf, port);
+	char tail[96];
+	snprintf(tail, sizeof tail, "%s%s", *pass_key ? " with pass key " : "", pass_key);
+	return use_device("trust", buf, port, tail);
 }
 
 int BTLib_SetPassKey(const char *key)
 {
 	if (!radio_open)
 		return -1;
-	fprintf(stderr, "BTLib: pass key %s\n", key ? key : "(none)");
+	snprintf(pass_key, sizeof pass_key, "%s", key ? key : "");
 	return 0;
 }
 
@@ -295,7 +299,7 @@ int BTLib_RegisterDeviceInfo(const unsigned char *buf)
 		i = nregs++;
 	}
 	regs[i] = rec;
-	log_dev("register", &rec, NULL);
+	log_dev("register", &rec, NULL, "");
 	return 0;
 }
 
@@ -310,7 +314,7 @@ int BTLib_DeleteDeviceInfo(const unsigned char *buf)
 		return -1;
 	memmove(&regs[i], &regs[i + 1], (nregs - i - 1) * sizeof *regs);
 	nregs--;
-	log_dev("delete", &rec, NULL);
+	log_dev("delete", &rec, NULL, "");
 	return 0;
 }
 
@@ -343,7 +347,7 @@ int BTLib_SetDefaultDevice(const unsigned char *buf, const char *port)
 		get_rec(&def, buf);
 	snprintf(def_port, sizeof def_port, "%s", port);
 	if (buf)
-		log_dev("default", &def, port);
+		log_dev("default", &def, port, "");
 	else
 		fprintf(stderr, "BTLib: default none on %s\n", port);
 	return 0;

@@ -104,6 +104,7 @@ Public Class BTLibVBTests
     <Fact>
     Public Sub SelectAndTrust_BindTheDeviceToThePort_DeviceOutOfRangeFails()
         Dim devs() As BTST_DEVICEINFO = Found()
+        Api.BTLib_SetPassKey(IntPtr.Zero)
         Dim world As String = Stderr(Sub()
                                          Assert.Equal(0, Api.BTLib_SelectDevice(devs(1), "COM5"))
                                          Assert.Equal(0, Api.BTLib_TrustDevice(devs(1), "COM5"))
@@ -120,10 +121,14 @@ Public Class BTLibVBTests
 
     <Fact>
     Public Sub PassKeyAndWakeOn_KeepWhatTheyAreGiven()
-        Assert.Equal("BTLib: pass key 1234" & vbLf & "BTLib: pass key (none)" & vbLf, _
+        Dim devs() As BTST_DEVICEINFO = Found()
+        Assert.Equal("BTLib: trust Printer 3500T (00:11:22:33:44:55) on COM5 with pass key 1234" & vbLf & _
+                     "BTLib: trust Printer 3500T (00:11:22:33:44:55) on COM5" & vbLf, _
                      Stderr(Sub()
                                 Assert.Equal(0, Api.BTLib_SetPassKey("1234"))
+                                Api.BTLib_TrustDevice(devs(0), "COM5")
                                 Assert.Equal(0, Api.BTLib_SetPassKey(IntPtr.Zero))
+                                Api.BTLib_TrustDevice(devs(0), "COM5")
                             End Sub))
         Dim status As Int32
         Assert.Equal(0, Api.BTLib_SetWakeOnStatus(1))
