@@ -43,7 +43,7 @@ static partial class Program
         Console.WriteLine("after load, Code39: enable " + en + ", max " + mx);
 
         string barcodes = Path.Combine(Path.GetTempPath(), "example-barcodes.txt");
-        File.WriteAllText(barcodes, "2,A1234B\n");
+        File.WriteAllText(barcodes, "2,A1234B\n1,CODE39-7\n");
         Environment.SetEnvironmentVariable("DEVICE_BARCODES", barcodes);
         Api.OBROpen(IntPtr.Zero, 0);
         byte num = 0;
@@ -55,6 +55,10 @@ static partial class Program
         byte len = 0;
         Api.OBRGets(data, ref i, ref len);
         Console.WriteLine("read: " + Encoding.ASCII.GetString(data, 0, len) + ", code type " + i + ", length " + len);
+        Api.OBRStartScanning(0);
+        Api.OBRGets(data, ref i, ref len);
+        Api.OBRStopScanning();
+        Console.WriteLine("next read: " + Encoding.ASCII.GetString(data, 0, len) + ", code type " + i);
         Api.OBRClose();
     }
 }
