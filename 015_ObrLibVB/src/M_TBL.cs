@@ -3,11 +3,12 @@ namespace ObrLibVB
     /// <summary>
     /// The scanner's whole option table, as Api.OBRGetAllOptions and Api.OBRSetAllOptions pack and
     /// unpack it: Code, the symbology blocks of six bytes each (enable, min, max, out format,
-    /// check digit, check char), Resv, the eight single bytes Type to Dumy, then 13 Int32 values.
+    /// check digit, check char), Resv, the eight single bytes Type to Dumy, then the Int32 values
+    /// cmp_ct to dwDecodeLevel.
     /// </summary>
     public class M_TBL
     {
-        /// <summary>Table size in bytes: 4 + 15 x 6 + 2 + 8 + 52.</summary>
+        /// <summary>Buffer size in bytes, as the comment in ByteBufToMTbl gives it: 4 + 15 x 6 + 2 + 8 + 52.</summary>
         public readonly int length = 156;
 
         public int Code;
