@@ -15,25 +15,6 @@ using VbDef = ClbSysVB.Def;
 /// </summary>
 public class ClbSysTests
 {
-    [DllImport("libc")] static extern int dup(int fd);
-    [DllImport("libc")] static extern int dup2(int fd, int fd2);
-    [DllImport("libc")] static extern int close(int fd);
-
-    static string Stderr(Action action)
-    {
-        string path = Path.GetTempFileName();
-        int saved = dup(2);
-        using (var file = new FileStream(path, FileMode.Open, FileAccess.Write))
-        {
-            dup2((int)file.SafeFileHandle.DangerousGetHandle(), 2);
-            try { action(); }
-            finally { dup2(saved, 2); close(saved); }
-        }
-        string text = File.ReadAllText(path);
-        File.Delete(path);
-        return text;
-    }
-
     static Button Field(Form form, string name)
     {
         return (Button)form.GetType().GetField(name, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(form);
@@ -44,7 +25,7 @@ public class ClbSysTests
     {
         var form = new CSSysLibDemo.Form1();
         form.Show();
-        Assert.Contains("power off", Stderr(() => Field(form, "btn_PowerOff").PerformClick()));
+        Assert.Contains("power off", NativeStderr.Of(() => Field(form, "btn_PowerOff").PerformClick()));
         Field(form, "btn_Exit").PerformClick();
         Assert.True(form.IsDisposed);
         foreach (string button in new[] { "btn_PowerOff", "btn_Exit" })
@@ -81,13 +62,13 @@ public class ClbSysTests
         Assert.True(CsApi.CLBSetVirtualOffMode(CsDef.CLB_VIRTUALOFF_DISABLE));
         Assert.True(CsApi.CLBGetVirtualOffMode(ref mode));
         Assert.Equal(CsDef.CLB_VIRTUALOFF_DISABLE, mode);
-        Assert.Contains("soft reset", Stderr(CsApi.CLBSoftReset));
+        Assert.Contains("soft reset", NativeStderr.Of(CsApi.CLBSoftReset));
     }
 
     [Fact]
     public void ClbSysCs_Indicators()
     {
-        string world = Stderr(() =>
+        string world = NativeStderr.Of(() =>
         {
             Assert.True(CsApi.CLBSetIndicator(CsDef.CLB_LED_ORANGE, 3000, 200, 300));
             Assert.True(CsApi.CLBPlayBuzzer(CsDef.B_SCANEND, 4000, 150));
@@ -164,7 +145,7 @@ public class ClbSysTests
         Assert.Equal(0xBEEF, user);
         Environment.SetEnvironmentVariable("DEVICE_CHARGER", "0");
         Assert.Equal(0, CsApi.CLBCheckCharger(100));
-        Assert.Equal("DirectClb: display off\nDirectClb: display on\n", Stderr(() => { CsApi.CLBDisplayOff(); CsApi.CLBDisplayOn(); }));
+        Assert.Equal("DirectClb: display off\nDirectClb: display on\n", NativeStderr.Of(() => { CsApi.CLBDisplayOff(); CsApi.CLBDisplayOn(); }));
     }
 
     [Fact]
@@ -191,13 +172,13 @@ public class ClbSysTests
         Assert.True(VbApi.CLBSetVirtualOffMode(VbDef.CLB_VIRTUALOFF_ENABLE));
         Assert.True(VbApi.CLBGetVirtualOffMode(ref mode));
         Assert.Equal(VbDef.CLB_VIRTUALOFF_ENABLE, mode);
-        Assert.Equal("DirectClb: power off\nDirectClb: soft reset\n", Stderr(() => { VbApi.CLBPowerOff(); VbApi.CLBSoftReset(); }));
+        Assert.Equal("DirectClb: power off\nDirectClb: soft reset\n", NativeStderr.Of(() => { VbApi.CLBPowerOff(); VbApi.CLBSoftReset(); }));
     }
 
     [Fact]
     public void ClbSysVB_Indicators()
     {
-        string world = Stderr(() =>
+        string world = NativeStderr.Of(() =>
         {
             Assert.True(VbApi.CLBSetIndicator(VbDef.CLB_LED_RED, VbDef.CLB_LED_MAXTIME, 100, 900));
             Assert.True(VbApi.CLBPlayBuzzer(VbDef.B_USERDEF, VbDef.MIN_BUZZER_FREQ, 80));
@@ -270,6 +251,6 @@ public class ClbSysTests
         Assert.Equal(1234, user);
         Environment.SetEnvironmentVariable("DEVICE_CHARGER", null);
         Assert.Equal(0, VbApi.CLBCheckCharger(100));
-        Assert.Equal("DirectClb: display off\nDirectClb: display on\n", Stderr(() => { VbApi.CLBDisplayOff(); VbApi.CLBDisplayOn(); }));
+        Assert.Equal("DirectClb: display off\nDirectClb: display on\n", NativeStderr.Of(() => { VbApi.CLBDisplayOff(); VbApi.CLBDisplayOn(); }));
     }
 }

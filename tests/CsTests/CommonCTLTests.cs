@@ -22,24 +22,6 @@ public class CommonCTLTests : IDisposable
         Environment.SetEnvironmentVariable("DEVICE_FILE_PICK", null);
     }
 
-    /// <summary>What native code writes to stderr while the action runs.</summary>
-    static string NativeStderr(Action action)
-    {
-        string path = Path.GetTempFileName();
-        int saved = dup(2), fd = open(path, 0x241, 0x1a4);   // O_WRONLY | O_CREAT | O_TRUNC, 0644
-        dup2(fd, 2);
-        close(fd);
-        try { action(); }
-        finally { dup2(saved, 2); close(saved); }
-        string text = File.ReadAllText(path);
-        File.Delete(path);
-        return text;
-    }
-    [DllImport("libc")] static extern int dup(int fd);
-    [DllImport("libc")] static extern int dup2(int fd, int fd2);
-    [DllImport("libc")] static extern int close(int fd);
-    [DllImport("libc")] static extern int open(string path, int flags, int mode);
-
     static void Call(object form, string handler, EventArgs e)
     {
         form.GetType().GetMethod(handler, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(form, new object[] { form, e });
@@ -70,7 +52,7 @@ public class CommonCTLTests : IDisposable
     [Fact]
     public void WaitCursor_BothLibrariesShowAndHideIt()
     {
-        string err = NativeStderr(() =>
+        string err = NativeStderr.Of(() =>
         {
             VB.Api.CTLDispWaitCursor();
             VB.Api.CTLUndispWaitCursor();
@@ -88,7 +70,7 @@ public class CommonCTLTests : IDisposable
         {
             form.Show();
             Environment.SetEnvironmentVariable("DEVICE_MSGBOX_ANSWERS", "101");
-            string err = NativeStderr(() => Call(form, "btn_YNCancel_Click", EventArgs.Empty));
+            string err = NativeStderr.Of(() => Call(form, "btn_YNCancel_Click", EventArgs.Empty));
             Assert.Equal("[CommonCTL] MessageBox \"DT-X5 Demo\": \"YesNoCancel BOX\" (type 3) -> 101\n", err);
             Assert.True(form.Visible);
         }
