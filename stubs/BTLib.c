@@ -39,11 +39,17 @@ static char def_port[32];
 static int has_def;
 static char pass_key[64];
 
-static int record_size(void)
+/* How many UUIDs the caller's device record holds. */
+static int record_uuids(void)
 {
 	const char *s = getenv("DEVICE_BT_UUIDS");
 	int n = s && *s ? atoi(s) : 8;
-	return 220 + 2 * (n < 0 ? 0 : n > MAX_UUIDS ? MAX_UUIDS : n);
+	return n < 0 ? 0 : n > MAX_UUIDS ? MAX_UUIDS : n;
+}
+
+static int record_size(void)
+{
+	return 220 + 2 * record_uuids();
 }
 
 static void get_rec(struct dev *d, const void *buf)
@@ -52,9 +58,13 @@ static void get_rec(struct dev *d, const void *buf)
 	memcpy(d, buf, record_size());
 }
 
+/* A record holds no more profiles than it has UUID entries. */
 static void put_rec(void *buf, const struct dev *d)
 {
-	memcpy(buf, d, record_size());
+	struct dev r = *d;
+	if (r.profiles > record_uuids())
+		r.profiles = record_uuids();
+	memcpy(buf, &r, record_size());
 }
 
 /* UTF-8 (or ASCII) text into a zero-padded UTF-16 field of n units. */
