@@ -45,8 +45,8 @@ class TriggerKeys : IMessageFilter
     {
         if (m.Msg != WM_KEYDOWN && m.Msg != WM_KEYUP)
             return false;
-        Keys trigger = (Keys)(m.WParam.ToInt64() & 0xFFFF) == Keys.F11 ? Keys.F21
-                     : (Keys)(m.WParam.ToInt64() & 0xFFFF) == Keys.F12 ? Keys.F24 : Keys.None;
+        Keys key = (Keys)m.WParam.ToInt32() & Keys.KeyCode;
+        Keys trigger = key == Keys.F11 ? Keys.F21 : key == Keys.F12 ? Keys.F24 : Keys.None;
         if (trigger == Keys.None)
             return false;
         Type msg = PostMessage.GetParameters()[1].ParameterType;
