@@ -26,7 +26,7 @@ namespace CommonCTLVB
 			return ret;
 		}
 
-		public static bool CTLFileDialogControl(IntPtr NullPtr1, IntPtr NullPtr2, string pDefaultFolder, int dwOperateMode, string pReturnFilePath, string pMaskExtension)
+		public static bool CTLFileDialogControl(IntPtr NullPtr1, IntPtr NullPtr2, string pDefaultFolder, int dwOperateMode, ref string pReturnFilePath, string pMaskExtension)
 		{
 			bool ret = dllApi.CTLFileDialogControl(NullPtr1, NullPtr2, ref pDefaultFolder, dwOperateMode, ref pReturnFilePath, ref pMaskExtension);
 			return ret;
@@ -35,7 +35,7 @@ namespace CommonCTLVB
 		/// <summary>
 		/// Passes a raw pointer in place of the mask-extension string.
 		/// </summary>
-		public static bool CTLFileDialogControl(IntPtr NullPtr1, IntPtr NullPtr2, string pDefaultFolder, int dwOperateMode, string pReturnFilePath, IntPtr NullPtr3)	// for IE or Shell
+		public static bool CTLFileDialogControl(IntPtr NullPtr1, IntPtr NullPtr2, string pDefaultFolder, int dwOperateMode, ref string pReturnFilePath, IntPtr NullPtr3)	// for IE or Shell
 		{
 			bool ret = dllApi.CTLFileDialogControl(NullPtr1, NullPtr2, ref pDefaultFolder, dwOperateMode, ref pReturnFilePath, NullPtr3);
 			return ret;

@@ -154,7 +154,7 @@ namespace CalibCs
 			#region  *** Information : FileDialogControl Information method ***
 			//*************************************************************************************
 			public static bool CTLFileDialogControl(IntPtr NullPtr1, IntPtr NullPtr2, string pDefaultFolder, 
-											int dwOperateMode, string pReturnFilePath, string pMaskExtension)
+											int dwOperateMode, ref string pReturnFilePath, string pMaskExtension)
 			{
 				//Information : FileDialogControl Information method
 				bool bRes = false;
@@ -163,7 +163,7 @@ namespace CalibCs
 				// the dialog itself reports false, so callers cannot tell the two apart.
 				try{
 					//OK
-					bRes = dllApi.CTLFileDialogControl(NullPtr1, NullPtr2, pDefaultFolder, dwOperateMode, pReturnFilePath, pMaskExtension);
+					bRes = dllApi.CTLFileDialogControl(NullPtr1, NullPtr2, pDefaultFolder, dwOperateMode, ref pReturnFilePath, pMaskExtension);
 				}
 				catch(Exception Ex){
 					//NG
@@ -177,14 +177,14 @@ namespace CalibCs
 			/// string.
 			/// </summary>
 			public static bool CTLFileDialogControl(IntPtr NullPtr1, IntPtr NullPtr2, string pDefaultFolder, 
-											int dwOperateMode, string pReturnFilePath, IntPtr NullPtr3)
+											int dwOperateMode, ref string pReturnFilePath, IntPtr NullPtr3)
 			{
 				//Information : FileDialogControl Information method
 				bool bRes = false;
 
 				try{
 					//OK
-					bRes = dllApi.CTLFileDialogControl(NullPtr1, NullPtr2, pDefaultFolder, dwOperateMode, pReturnFilePath, NullPtr3);
+					bRes = dllApi.CTLFileDialogControl(NullPtr1, NullPtr2, pDefaultFolder, dwOperateMode, ref pReturnFilePath, NullPtr3);
 				}
 				catch(Exception Ex){
 					//NG
@@ -242,14 +242,13 @@ namespace CalibCs
 				/// </summary>
 				[DllImport("CommonCTL.dll")]public static extern int	CTLMessageBox(IntPtr NullPtr, string lpText, string lpCaption, int uType);
 				/// <summary>
-				/// pReturnFilePath is marshalled as an input string, so anything the native side
-				/// writes into it is not copied back to the caller; the return value is the only
-				/// result this overload yields.
+				/// pReturnFilePath is marshalled as a by-ref buffer, so the native side writes the
+				/// chosen path into it, up to its current length, and the caller gets it back.
 				/// </summary>
 				[DllImport("CommonCTL.dll")]public static extern bool	CTLFileDialogControl(IntPtr NullPtr1, IntPtr NullPtr2, string pDefaultFolder, int dwOperateMode, 
-														string pReturnFilePath, string pMaskExtension);
+														[MarshalAs(UnmanagedType.VBByRefStr)] ref string pReturnFilePath, string pMaskExtension);
 				[DllImport("CommonCTL.dll")]public static extern bool	CTLFileDialogControl(IntPtr NullPtr1, IntPtr NullPtr2, string pDefaultFolder, int dwOperateMode, 
-														string pReturnFilePath, IntPtr NullPtr3);
+														[MarshalAs(UnmanagedType.VBByRefStr)] ref string pReturnFilePath, IntPtr NullPtr3);
 				[DllImport("CommonCTL.dll")]public static extern void	CTLDispWaitCursor();
 				[DllImport("CommonCTL.dll")]public static extern void	CTLUndispWaitCursor();
 			}

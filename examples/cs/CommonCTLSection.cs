@@ -17,14 +17,15 @@ static partial class Program
 
         Environment.SetEnvironmentVariable("DEVICE_FILE_PICK", @"\Program Files\DTX5VDemoVB\a.jpg");
         Console.WriteLine("CommonCTLVB file dialog, file picked: " + CommonCTLVB.Api.CTLFileDialogControl(
-            IntPtr.Zero, IntPtr.Zero, @"\Program Files", CommonCTLVB.Def.CTL_FD_FILEOPEN, buffer, "*.jpg"));
+            IntPtr.Zero, IntPtr.Zero, @"\Program Files", CommonCTLVB.Def.CTL_FD_FILEOPEN, ref buffer, "*.jpg") + " " + buffer.Split('\0')[0]);
+        buffer = new string(' ', 260);
         Console.WriteLine("CommonCTLCS file dialog, file picked: " + CalibCs.CommonCTLCS.Api.CTLFileDialogControl(
-            IntPtr.Zero, IntPtr.Zero, @"\Program Files", CalibCs.CommonCTLCS.Def.CTL_FD_FILEOPEN, buffer, IntPtr.Zero));
+            IntPtr.Zero, IntPtr.Zero, @"\Program Files", CalibCs.CommonCTLCS.Def.CTL_FD_FILEOPEN, ref buffer, IntPtr.Zero) + " " + buffer.Split('\0')[0]);
         Environment.SetEnvironmentVariable("DEVICE_FILE_PICK", null);
         Console.WriteLine("CommonCTLVB file dialog, cancelled: " + CommonCTLVB.Api.CTLFileDialogControl(
-            IntPtr.Zero, IntPtr.Zero, @"\Program Files", CommonCTLVB.Def.CTL_FD_FILEOPEN, buffer, IntPtr.Zero));
+            IntPtr.Zero, IntPtr.Zero, @"\Program Files", CommonCTLVB.Def.CTL_FD_FILEOPEN, ref buffer, IntPtr.Zero));
         Console.WriteLine("CommonCTLCS file dialog, cancelled: " + CalibCs.CommonCTLCS.Api.CTLFileDialogControl(
-            IntPtr.Zero, IntPtr.Zero, @"\Program Files", CalibCs.CommonCTLCS.Def.CTL_FD_FILEOPEN, buffer, "*.jpg"));
+            IntPtr.Zero, IntPtr.Zero, @"\Program Files", CalibCs.CommonCTLCS.Def.CTL_FD_FILEOPEN, ref buffer, "*.jpg"));
 
         CommonCTLVB.Api.CTLDispWaitCursor();
         CommonCTLVB.Api.CTLUndispWaitCursor();

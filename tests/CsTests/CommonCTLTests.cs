@@ -37,16 +37,25 @@ public class CommonCTLTests : IDisposable
         Assert.Equal(CS.Def.CTL_I_CONTINUE, CS.Api.CTLMessageBox(0, "Go on?", "T", CS.Def.CTL_M_CANCELTRYCONTINUE));
     }
 
+    delegate bool FileDialog(ref string path);
+
     [Fact]
-    public void FileDialog_TrueWhenAFileIsPicked_FalseWhenCancelled()
+    public void FileDialog_EveryOverloadGivesThePickedPathBack_FalseWhenCancelled()
     {
-        string buffer = new string(' ', 260);
-        Environment.SetEnvironmentVariable("DEVICE_FILE_PICK", @"\Program Files\DTX5VDemoVB\a.jpg");
-        Assert.True(VB.Api.CTLFileDialogControl(IntPtr.Zero, IntPtr.Zero, @"\Program Files", VB.Def.CTL_FD_FILEOPEN, buffer, "*.jpg"));
-        Assert.True(CS.Api.CTLFileDialogControl(IntPtr.Zero, IntPtr.Zero, @"\Program Files", CS.Def.CTL_FD_FILEOPEN, buffer, IntPtr.Zero));
-        Environment.SetEnvironmentVariable("DEVICE_FILE_PICK", null);
-        Assert.False(VB.Api.CTLFileDialogControl(IntPtr.Zero, IntPtr.Zero, @"\Program Files", VB.Def.CTL_FD_FILEOPEN, buffer, IntPtr.Zero));
-        Assert.False(CS.Api.CTLFileDialogControl(IntPtr.Zero, IntPtr.Zero, @"\Program Files", CS.Def.CTL_FD_FILEOPEN, buffer, "*.jpg"));
+        string pick = @"\Program Files\DTX5VDemoVB\a.jpg";
+        foreach (FileDialog dialog in new FileDialog[] {
+            (ref string b) => VB.Api.CTLFileDialogControl(IntPtr.Zero, IntPtr.Zero, @"\Program Files", VB.Def.CTL_FD_FILEOPEN, ref b, "*.jpg"),
+            (ref string b) => VB.Api.CTLFileDialogControl(IntPtr.Zero, IntPtr.Zero, @"\Program Files", VB.Def.CTL_FD_FILEOPEN, ref b, IntPtr.Zero),
+            (ref string b) => CS.Api.CTLFileDialogControl(IntPtr.Zero, IntPtr.Zero, @"\Program Files", CS.Def.CTL_FD_FILEOPEN, ref b, "*.jpg"),
+            (ref string b) => CS.Api.CTLFileDialogControl(IntPtr.Zero, IntPtr.Zero, @"\Program Files", CS.Def.CTL_FD_FILEOPEN, ref b, IntPtr.Zero) })
+        {
+            string buffer = new string(' ', 260);
+            Environment.SetEnvironmentVariable("DEVICE_FILE_PICK", pick);
+            Assert.True(dialog(ref buffer));
+            Assert.Equal(pick, buffer.Split('\0')[0]);
+            Environment.SetEnvironmentVariable("DEVICE_FILE_PICK", null);
+            Assert.False(dialog(ref buffer));
+        }
     }
 
     [Fact]
