@@ -38,7 +38,7 @@ Public Class frmViewImage
         Me.PopulatelbSelImage()
         'set focus to lbSelImage
         Me.lbSelImage.Focus()
-        ' Index 0 is the first image, or the blank entry when the folder has no .jpg files.
+        ' Index 0 is the first image, or the blank entry when there is no .jpg file to list.
         Me.lbSelImage.SelectedIndex = 0
 
     End Sub
@@ -76,8 +76,9 @@ Public Class frmViewImage
         Me.lbSelImage.Items.Clear()
 
         Dim sFPath As String
-        ' When the folder is missing, the list stays empty and no blank entry is added.
+        ' When the folder is missing, the list holds only the blank entry.
         If Not Directory.Exists(sPROJFOLDERPATH) Then
+            Me.lbSelImage.Items.Add("")
             Exit Sub
         End If
         '***Display all image file

@@ -178,4 +178,18 @@ Public Class DemoScreensTests
             Next
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ViewImage_FolderGone_ListsOnlyTheBlankEntry()
+        Dim folder As String = sPROJFOLDERPATH.Replace("\", "/")
+        Directory.Move(folder, folder & "-away")
+        Try
+            g_frmOthers = Shown(New frmOthers())
+            g_frmOthers.btnViewImage.PerformClick()
+            Assert.Equal({""}, g_frmViewImage.lbSelImage.Items.Cast(Of String)())
+            Assert.True(g_frmViewImage.Visible)
+        Finally
+            Directory.Move(folder & "-away", folder)
+        End Try
+    End Sub
 End Class
