@@ -114,7 +114,7 @@ Public Class frmUpLdPrint
         If System.IO.File.Exists(stDataFile) Then
 
             ' The True argument lets the reader pick the encoding from a byte order mark.
-            Dim msr As New System.IO.StreamReader(stDataFile, True)
+            Using msr As New System.IO.StreamReader(stDataFile, True)
 
             While msr.Peek <> -1
                 Dim msTmp As String
@@ -126,7 +126,7 @@ Public Class frmUpLdPrint
                 msTmp = msr.ReadLine()
 
                 ' Each line must hold at least three commas; with fewer, IndexOf returns -1 and
-                ' Substring throws, and nothing here catches it.
+                ' Substring throws: the reader is closed and proc_btnBTPrint reports the failure.
                 q_no = msTmp.IndexOf(",")
                 p_no = msTmp.IndexOf(",", q_no + 1)
                 s_date = msTmp.IndexOf(",", p_no + 1)
@@ -149,7 +149,7 @@ Public Class frmUpLdPrint
                 bytData = System.Text.Encoding.ASCII.GetBytes(strConv)
                 BWrite(hComm, bytData)
             End While
-            msr.Close()
+            End Using
 
         End If
 
@@ -461,14 +461,18 @@ Public Class frmUpLdPrint
 
         ' Print Title
 
-        bStatus = BTP_Write_ScanCodes(hComm)
+        Try
+            bStatus = BTP_Write_ScanCodes(hComm)
+        Catch ex As Exception
+            bStatus = False
+        End Try
 
         For i = 0 To 20000
             Application.DoEvents()
         Next
 
-        ' BTP_Write_ScanCodes only ever returns True; a failed write reaches this method as an
-        ' exception from BWrite, not as False.
+        ' BTP_Write_ScanCodes only ever returns True; a failed write (an exception from BWrite)
+        ' or an unreadable line is caught above and counts as False.
         If Not bStatus Then
 
             CTLMessageBox(IntPtr.Zero, "BT_WriteFile is" _

@@ -10,11 +10,12 @@ Public Class BTPrintTests
     Private Shared ReadOnly PortDir As String = Path.Combine(Path.GetTempPath(), "BTPrintTests")
     Private Shared ReadOnly COM5 As String = Path.Combine(PortDir, "COM5")
 
-    ''' <summary>Two records in StockData.txt, BT Print pressed, the confirmation answered; gives stderr.</summary>
-    Private Shared Function Print(ByVal answer As String) As String
+    ''' <summary>Two records in StockData.txt, BT Print pressed, the confirmation answered, the port's
+    ''' file in PortDir (or comDir); gives stderr.</summary>
+    Private Shared Function Print(ByVal answer As String, Optional ByVal comDir As String = Nothing) As String
         Directory.CreateDirectory(PortDir)
         File.Delete(COM5)
-        Environment.SetEnvironmentVariable("DEVICE_COM_DIR", PortDir)
+        Environment.SetEnvironmentVariable("DEVICE_COM_DIR", If(comDir, PortDir))
         Environment.SetEnvironmentVariable("DEVICE_MSGBOX_ANSWERS", answer)
         GeneralInit()
         File.WriteAllText(sSTOCKFOLDERPATH & "\" & sSTOCKFILENAME, _
@@ -60,6 +61,17 @@ Public Class BTPrintTests
         BTLibVBTests.InRange()
         Assert.Contains("""BT_Inquiry is\nfailed\nDevNum:0"" (type 1)", Print(""))
         Assert.False(File.Exists(COM5))
+        Assert.True(RadioClosed())
+    End Sub
+
+    ''' <summary>A port whose writes fail: a full disk behind it.</summary>
+    <Fact>
+    Public Sub BTPrint_WriteFails_ToldAndRadioClosed()
+        BTLibVBTests.InRange("Printer 3500T,00:11:22:33:44:55")
+        Dim full As String = Path.Combine(PortDir, "full")
+        Directory.CreateDirectory(full)
+        System.Diagnostics.Process.Start("ln", "-sf /dev/full " & Path.Combine(full, "COM5")).WaitForExit()
+        Assert.Contains("""BT_WriteFile is\nfailed"" (type 1)", Print("102", full))
         Assert.True(RadioClosed())
     End Sub
 End Class
