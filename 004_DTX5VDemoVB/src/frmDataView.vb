@@ -100,10 +100,17 @@ Public Class frmDataView
         ' The old file is removed before the box text is written to the same path.
         File.Delete(filename)
 
-        Dim sw As New StreamWriter(filename)
-        sw.Write(strDataview)
-        sw.Flush()
-        sw.Close()
+        ' When the write fails (a full disk), the file is closed, the user is told and the text
+        ' stays in the box for another try.
+        Try
+            Using sw As New StreamWriter(filename)
+                sw.Write(strDataview)
+                sw.Flush()
+            End Using
+        Catch ex As Exception
+            Api.CTLMessageBox(IntPtr.Zero, "Write is" & vbLf & "failed", "DTX5VDemoVB", 1)
+            Exit Function
+        End Try
 
         g_frmMainMenu.Show()
         Me.Close()

@@ -3,6 +3,8 @@ Partial Class frmDispImage
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        ' The picture box does not release the image it shows: the loaded bitmap is released here.
+        If disposing AndAlso Me.pbImage.Image IsNot Nothing Then Me.pbImage.Image.Dispose()
         MyBase.Dispose(disposing)
     End Sub
 

@@ -69,6 +69,8 @@ Public Class frmOBRRead
     Public Function OBRTerminate() As Int32
         OBRClose()
         CloseHandle(m_hEvent)
+        ' Cleared so that the Closing handler does not close the same value a second time.
+        m_hEvent = IntPtr.Zero
         ' Nothing converts to 0 for Int32, so this always returns 0.
         Return Nothing
     End Function
@@ -100,12 +102,17 @@ Public Class frmOBRRead
                 str2 = (str1 & "," & iCodeType & "," & iBarcode & "," & iQnt)
 
                 Dim pFilePath As String = "\Program Files\DTX5VDemoVB\stock\StockData.txt"
-                Dim stream As StreamWriter
                 ' Append mode. The file is opened and closed for each entry, so every record
-                ' is written as soon as Enter is pressed.
-                stream = New StreamWriter(pFilePath, True, System.Text.Encoding.Default)
-                stream.WriteLine(str2)
-                stream.Close()
+                ' is written as soon as Enter is pressed. When the write fails (a full disk), the
+                ' file is closed, the user is told and the fields stay for another try.
+                Try
+                    Using stream As New StreamWriter(pFilePath, True, System.Text.Encoding.Default)
+                        stream.WriteLine(str2)
+                    End Using
+                Catch ex As Exception
+                    CommonCTLVB.Api.CTLMessageBox(IntPtr.Zero, "Write is" & vbLf & "failed", "DTX5VDemoVB", 1)
+                    Exit Sub
+                End Try
 
                 Me.txtBCDData.Text = ""
                 Me.txtCodeType.Text = ""
