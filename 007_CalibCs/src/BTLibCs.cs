@@ -497,6 +497,7 @@ namespace CalibCs
 				catch ( Exception e )
 				{
 					MessageBox.Show( e.ToString(), "Info BTLib_GetDeviceInfo()" );
+					ret = Def.BTERR_FAILED;
 				}
 
 				return ret;
