@@ -235,6 +235,15 @@ public class ImagerTests : IDisposable
         Assert.Equal(new[] { true, false, true, false, true, false }, new[] { ben, bssx, bchk, bxmit, bfull, bapp });
         Assert.Equal(0, Td.Api.TDGetSetupAll(Td.SetupType_t.SETUP_TYPE_CURRENT, all));
         Assert.True(all[(int)Td.Def.Symbol.SYM_CODE39]);
+
+        Assert.Equal(0, Td.Api.TDSetupOCR(Td.OCRMode_t.OCR_B, "dddd\0".ToCharArray(), "AB\0".ToCharArray(),
+            "CD\0".ToCharArray(), "0\0".ToCharArray(), Td.OCRDirection_t.TopToBottom));
+        char[] tm = new char[256], g = new char[256], h = new char[256], ck = new char[256];
+        var font = Td.OCRMode_t.OCR_DISABLED;
+        var way = Td.OCRDirection_t.LeftToRight;
+        Assert.Equal(0, Td.Api.TDGetSetupOCR(Td.SetupType_t.SETUP_TYPE_CURRENT, ref font, tm, g, h, ck, ref way));
+        Assert.Equal((Td.OCRMode_t.OCR_B, "dddd", "AB", "CD", "0", Td.OCRDirection_t.TopToBottom),
+            (font, Str(tm), Str(g), Str(h), Str(ck), way));
     }
 
     [Fact]
