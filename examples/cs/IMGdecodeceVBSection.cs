@@ -6,7 +6,7 @@ using IMGdecodeceVB;
 
 static partial class Program
 {
-    /// <summary>IMGdecodeceVB (011): the IMG* calls of IMGdecodece through Wrap.Api.</summary>
+    /// <summary>IMGdecodeceVB: the IMG* calls of IMGdecodece through Wrap.Api.</summary>
     static void IMGdecodeceVBSection()
     {
         string dir = ImagerScene("imgdecodecevb");

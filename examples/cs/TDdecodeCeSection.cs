@@ -4,7 +4,7 @@ using CalibCs;
 
 static partial class Program
 {
-    /// <summary>TDdecodeCe (013): the TD* imports of IMGdecodece called directly.</summary>
+    /// <summary>TDdecodeCe: the TD* imports of IMGdecodece called directly.</summary>
     static void TDdecodeCeSection()
     {
         string dir = ImagerScene("tddecodece");

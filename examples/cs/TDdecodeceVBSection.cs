@@ -4,7 +4,7 @@ using TDdecodeceVB;
 
 static partial class Program
 {
-    /// <summary>TDdecodeceVB (014): the TD* calls of IMGdecodece through Wrap.Api.</summary>
+    /// <summary>TDdecodeceVB: the TD* calls of IMGdecodece through Wrap.Api.</summary>
     static void TDdecodeceVBSection()
     {
         string dir = ImagerScene("tddecodecevb");

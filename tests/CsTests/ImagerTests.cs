@@ -10,7 +10,7 @@ using Img = IMGdecodeceVB.Wrap;
 using Td = TDdecodeceVB.Wrap;
 
 /// <summary>
-/// TDdecodeCe (013), TDdecodeceVB (014) and IMGdecodeceVB (011) on the stand-in IMGdecodece (one
+/// TDdecodeCe, TDdecodeceVB and IMGdecodeceVB on the stand-in IMGdecodece (one
 /// state for the process). Each test puts two barcodes and a 16x12 picture (pixel value = its
 /// index) in view and connects all three; TDdecodeCe's direct imports read what a wrapper sent.
 /// </summary>
