@@ -83,7 +83,7 @@ namespace CSCommonDemo
 		/// </summary>
 		private void btn_YNCancel_Click(object sender, System.EventArgs e)
 		{
-			Api.CTLMessageBox(System.IntPtr.Zero, "YesNoCancel BOX", "DT-X5 Demo", 3);
+			Api.CTLMessageBox(System.IntPtr.Zero, "YesNoCancel BOX", "DT-X5 Demo", Def.CTL_M_YESNOCANCEL);
 			// Focus goes back to this button after the message box closes, so its Delete handler
 			// still applies.
 			btn_YNCancel.Focus();

@@ -17,7 +17,7 @@ Public Class frmDataView
     ' Form Load
     Private Sub frmDataView_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Same fixed path that Proc_btnSave writes to; change both together.
-        Dim filename As String = "\Program Files\DTX5VDemoVB\stock\StockData.txt"
+        Dim filename As String = sSTOCKFOLDERPATH & "\" & sSTOCKFILENAME
 
         ' When the file is missing, the box keeps its empty text and no file is created.
         If System.IO.File.Exists(filename) Then
@@ -73,11 +73,12 @@ Public Class frmDataView
     End Sub
 
     ''' <summary>
-    ''' On 103 the form stays open and False is returned; any other result returns to the menu.
+    ''' When the answer is No the form stays open and False is returned; any other answer returns to
+    ''' the menu.
     ''' </summary>
     Private Function Proc_btnBack() As Boolean
-        Dim iresult As Integer = Api.CTLMessageBox(IntPtr.Zero, "Are you sure to go" & vbLf & "back without saving?", "DTX5VDemoVB", 4)
-        If iresult = 103 Then
+        Dim iresult As Integer = Api.CTLMessageBox(IntPtr.Zero, sNTFMSG_DVIEW_EXIT, sNTFMSG_TITLE, CTL_M_YESNO)
+        If iresult = CTL_I_NO Then
             Return False
         Else
             ' The menu is shown before this form closes, and focus is set on btnMenu2
@@ -89,14 +90,14 @@ Public Class frmDataView
     End Function
 
     Private Function Proc_btnSave() As Boolean
-        ' On 103 nothing is written and the form stays open.
-        Dim iresult As Integer = Api.CTLMessageBox(IntPtr.Zero, "Overwrite the exist" & vbLf & "ing data file?", "DTX5VDemoVB", 4)
-        If iresult = 103 Then
+        ' When the answer is No nothing is written and the form stays open.
+        Dim iresult As Integer = Api.CTLMessageBox(IntPtr.Zero, sNTFMSG_DVIEW_SAVE, sNTFMSG_TITLE, CTL_M_YESNO)
+        If iresult = CTL_I_NO Then
             Exit Function
         End If
 
         Dim strDataview As String = txtDataView.Text
-        Dim filename As String = "\Program Files\DTX5VDemoVB\stock\StockData.txt"
+        Dim filename As String = sSTOCKFOLDERPATH & "\" & sSTOCKFILENAME
         ' The old file is removed before the box text is written to the same path.
         File.Delete(filename)
 
@@ -108,7 +109,7 @@ Public Class frmDataView
                 sw.Flush()
             End Using
         Catch ex As Exception
-            Api.CTLMessageBox(IntPtr.Zero, "Write is" & vbLf & "failed", "DTX5VDemoVB", 1)
+            Api.CTLMessageBox(IntPtr.Zero, "Write is" & vbLf & "failed", sNTFMSG_TITLE, CTL_M_OK)
             Exit Function
         End Try
 

@@ -77,31 +77,31 @@ Public Class frmOBRRead
 
     Private Sub txtQuantity_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtQuantity.KeyUp
         Dim str1, str2 As String
-        Dim iBarcode, iCodeType, iQnt As String
+        Dim sBarcode, sCodeType, sQnt As String
 
         If e.KeyCode = Keys.Enter Then
-            iBarcode = Me.txtBCDData.Text.Trim()
-            iCodeType = Me.txtCodeType.Text.Trim()
-            iQnt = Me.txtQuantity.Text.Trim()
+            sBarcode = Me.txtBCDData.Text.Trim()
+            sCodeType = Me.txtCodeType.Text.Trim()
+            sQnt = Me.txtQuantity.Text.Trim()
 
             ' With no barcode nothing is written, and focus returns to the barcode box.
-            If (iBarcode.Length < 1) Then
+            If (sBarcode.Length < 1) Then
                 Me.txtCodeType.Text = ""
                 Me.txtBCDData.Focus()
-            ElseIf (iQnt.Length < 1) Then
+            ElseIf (sQnt.Length < 1) Then
                 Me.txtQuantity.Focus()
             Else
-                If (iCodeType.Length < 1) Then
+                If (sCodeType.Length < 1) Then
                     ' A blank type is recorded as "None".
-                    iCodeType = "None"
+                    sCodeType = "None"
                 End If
 
                 str1 = GetDateTime()
                 ' One record per line: timestamp,type,barcode,quantity, for example
                 ' "<time>,Manual,12345,3".
-                str2 = (str1 & "," & iCodeType & "," & iBarcode & "," & iQnt)
+                str2 = (str1 & "," & sCodeType & "," & sBarcode & "," & sQnt)
 
-                Dim pFilePath As String = "\Program Files\DTX5VDemoVB\stock\StockData.txt"
+                Dim pFilePath As String = sSTOCKFOLDERPATH & "\" & sSTOCKFILENAME
                 ' Append mode. The file is opened and closed for each entry, so every record
                 ' is written as soon as Enter is pressed. When the write fails (a full disk), the
                 ' file is closed, the user is told and the fields stay for another try.
@@ -110,7 +110,7 @@ Public Class frmOBRRead
                         stream.WriteLine(str2)
                     End Using
                 Catch ex As Exception
-                    CommonCTLVB.Api.CTLMessageBox(IntPtr.Zero, "Write is" & vbLf & "failed", "DTX5VDemoVB", 1)
+                    CommonCTLVB.Api.CTLMessageBox(IntPtr.Zero, "Write is" & vbLf & "failed", sNTFMSG_TITLE, CTL_M_OK)
                     Exit Sub
                 End Try
 
@@ -244,7 +244,7 @@ Public Class frmOBRRead
         Dim CodeType As Double
         Dim BCDLen As Byte
         Dim BCDData(256) As Byte
-        Dim iTbName As String
+        Dim sCodeTypeName As String
         Dim sNumName As String
         Dim [Event] As Double
 
@@ -253,10 +253,10 @@ Public Class frmOBRRead
         'Manage scanning with Trigger key
         If e.KeyCode = Keys.F21 Or e.KeyCode = Keys.F24 Then
             'Wait until event has been occurred
-            i = WaitForSingleObject(m_hEvent, 258)  'wait for 258msec
+            i = WaitForSingleObject(m_hEvent, WAIT_TIME)  'wait for 258msec
             ' A nonzero result means the 258 ms wait timed out or failed. The buffer is
             ' cleared so that a stale read never shows up on the next trigger.
-            If i <> 0 Then
+            If i <> WAIT_OBJECT_0 Then
                 OBRClearBuff()
                 Exit Sub
             End If
@@ -286,10 +286,10 @@ Public Class frmOBRRead
             BCDData(BCDLen) = 0
             sNumName = System.Text.Encoding.ASCII.GetString(BCDData, 0, BCDLen)
 
-            iTbName = GetCodeType(CodeType)
+            sCodeTypeName = GetCodeType(CodeType)
 
             Me.txtBCDData.Text = sNumName
-            Me.txtCodeType.Text = iTbName
+            Me.txtCodeType.Text = sCodeTypeName
 
             OBRClearBuff()
 

@@ -17,7 +17,7 @@ Public Class frmSetting
     ''' Setting Checked here fires the ON buttons' CheckedChanged handlers, which write back the
     ''' value just read, so the globals stay unchanged.
     ''' </summary>
-    Private Sub frmConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSetting_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         If g_bOBRVib = True Then
             rbVibON.Checked = True

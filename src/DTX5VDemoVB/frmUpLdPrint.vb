@@ -50,7 +50,7 @@ Public Class frmUpLdPrint
 
         ' Shell execute FLCE
         wRes = CreateProcess("flce.exe", _
-                            "/S " & """" & "\Program Files\DTX5VDemoVB\stock\StockData.txt" & """" & " " & _
+                            "/S " & """" & sSTOCKFOLDERPATH & "\" & sSTOCKFILENAME & """" & " " & _
                             "C:\DTX5VDemoVB\", _
                             Nothing, Nothing, 0, 0, Nothing, Nothing, _
                             buffer, pi)
@@ -83,7 +83,7 @@ Public Class frmUpLdPrint
         Dim strElementID As String
         Dim qty As String
         Dim price As String
-        Dim stDataFile As String = "\Program Files\DTX5VDemoVB\stock\StockData.txt"
+        Dim stDataFile As String = sSTOCKFOLDERPATH & "\" & sSTOCKFILENAME
 
         '******* Bluetooth Print Driver Configuration ****************
         bytData_tbl1(0) = "************************************************" & vbCrLf
@@ -365,19 +365,19 @@ Public Class frmUpLdPrint
         CTLDispWaitCursor()
         retCode = BTLib_Initialize()
         If retCode <> 0 Then
-            CTLMessageBox(IntPtr.Zero, "BT_Initialize is" & vbLf & "failed", "DTX5VDemoVB", 1)
+            CTLMessageBox(IntPtr.Zero, sERRMSG_BT_INIT, sNTFMSG_TITLE, CTL_M_OK)
             GoTo ExitFunc
         End If
 
         dwTime = 2000
         retCode = BTLib_Inquiry(dwDevNum, dwTime)
         If retCode <> 0 Then
-            CTLMessageBox(IntPtr.Zero, "BT_Inquiry is" & vbLf & "failed", "DTX5VDemoVB", 1)
+            CTLMessageBox(IntPtr.Zero, sERRMSG_BT_INQ, sNTFMSG_TITLE, CTL_M_OK)
             GoTo ExitFunc
         End If
 
         If dwDevNum < 1 Then
-            CTLMessageBox(IntPtr.Zero, "BT_Inquiry is" & vbLf & "failed" & vbLf & "DevNum:" & CStr(dwDevNum), "DTX5VDemoVB", 1)
+            CTLMessageBox(IntPtr.Zero, sERRMSG_BT_INQ & vbLf & "DevNum:" & CStr(dwDevNum), sNTFMSG_TITLE, CTL_M_OK)
             GoTo ExitFunc
         End If
 
@@ -390,8 +390,8 @@ Public Class frmUpLdPrint
 
         retCode = BTLib_GetDeviceInfo(stDevInfo, dwDevNum)
         If retCode <> 0 Then
-            CTLMessageBox(IntPtr.Zero, "BT_GetDeviceInfo is" & vbLf & _
-                "failed" & vbLf & "DevNum:" & CStr(dwDevNum), "DTX5VDemoVB", 1)
+            CTLMessageBox(IntPtr.Zero, sERRMSG_BT_GETDEVINF & vbLf & _
+                "DevNum:" & CStr(dwDevNum), sNTFMSG_TITLE, CTL_M_OK)
             GoTo ExitFunc
         End If
 
@@ -399,37 +399,35 @@ Public Class frmUpLdPrint
         ' change together.
         retCode = BTLib_SelectDevice(stDevInfo(0), "COM5")
         If retCode <> 0 Then
-            CTLMessageBox(IntPtr.Zero, "BT_SelectDevice is" & vbLf & "failed", "DTX5VDemoVB", 1)
+            CTLMessageBox(IntPtr.Zero, sERRMSG_BT_SELDEV, sNTFMSG_TITLE, CTL_M_OK)
             GoTo ExitFunc
         End If
 
         CTLUndispWaitCursor()
 
-        stMsg = "Print to following" & vbLf & "BT device. OK?" & vbLf
+        stMsg = sNTFMSG_BT_CONFPRT & vbLf
         stMsg = stMsg & "Dev Found: " & CStr(dwDevNum) & vbLf
         stMsg = stMsg & "Print to: " & vbLf
         stMsg = stMsg & stDevInfo(0).DeviceName
 
-        ' A reply of 103 cancels the print.
-        If CTLMessageBox(IntPtr.Zero, stMsg, "DTX5VDemoVB", 4) = 103 Then
+        ' No cancels the print.
+        If CTLMessageBox(IntPtr.Zero, stMsg, sNTFMSG_TITLE, CTL_M_YESNO) = CTL_I_NO Then
             GoTo ExitFunc
         End If
 
         Me.Refresh()
         CTLDispWaitCursor()
-        ' The access flags are GENERIC_READ and GENERIC_WRITE, 3 is OPEN_EXISTING and 128 is
-        ' FILE_ATTRIBUTE_NORMAL.
-        hComm = CreateFile("COM5:", &H80000000 Or &H40000000, _
+        hComm = CreateFile("COM5:", GENERIC_READ Or GENERIC_WRITE, _
                             0, _
                             IntPtr.Zero, _
-                            3, _
-                            128, _
+                            OPEN_EXISTING, _
+                            FILE_ATTRIBUTE_NORMAL, _
                             IntPtr.Zero)
 
         ' check the handle.
-        If hComm.ToInt32 = -1 Then
+        If hComm.ToInt32 = INVALID_HANDLE_VALUE Then
 
-            CTLMessageBox(IntPtr.Zero, "BT_CreateFile is" & vbLf & "failed", "DTX5VDemoVB", 1)
+            CTLMessageBox(IntPtr.Zero, sERRMSG_BT_CRTFILE, sNTFMSG_TITLE, CTL_M_OK)
             bStatus = CloseHandle(hComm)
             GoTo ExitFunc
         End If
@@ -440,7 +438,7 @@ Public Class frmUpLdPrint
         ' If GetCommState fails, exit and notify the user.
         If Not bStatus Then
 
-            CTLMessageBox(IntPtr.Zero, "BT_GetCommState is" & vbLf & "failed", "DTX5VDemoVB", 1)
+            CTLMessageBox(IntPtr.Zero, sERRMSG_BT_GETCOMST, sNTFMSG_TITLE, CTL_M_OK)
             bStatus = CloseHandle(hComm)
             GoTo ExitFunc
         End If
@@ -452,7 +450,7 @@ Public Class frmUpLdPrint
 
         If Not bStatus Then
 
-            CTLMessageBox(IntPtr.Zero, "BT_SetCommState is" & vbLf & "failed", "DTX5VDemoVB", 1)
+            CTLMessageBox(IntPtr.Zero, sERRMSG_BT_SETCOMST, sNTFMSG_TITLE, CTL_M_OK)
             bStatus = CloseHandle(hComm)
             GoTo ExitFunc
         End If
@@ -475,8 +473,7 @@ Public Class frmUpLdPrint
         ' or an unreadable line is caught above and counts as False.
         If Not bStatus Then
 
-            CTLMessageBox(IntPtr.Zero, "BT_WriteFile is" _
-                            & vbLf & "failed", "DTX5VDemoVB", 1)
+            CTLMessageBox(IntPtr.Zero, sERRMSG_BT_WRTFILE, sNTFMSG_TITLE, CTL_M_OK)
             bStatus = CloseHandle(hComm)
             GoTo ExitFunc
 
@@ -487,7 +484,7 @@ Public Class frmUpLdPrint
 
         If Not bStatus Then
 
-            CTLMessageBox(IntPtr.Zero, "BT_CloseHandle is" & vbLf & "failed", "DTX5VDemoVB", 1)
+            CTLMessageBox(IntPtr.Zero, sERRMSG_BT_CLSHNDL, sNTFMSG_TITLE, CTL_M_OK)
             bStatus = CloseHandle(hComm)
             GoTo ExitFunc
 
@@ -495,7 +492,7 @@ Public Class frmUpLdPrint
 
         retCode = BTLib_DeInitialize()
         If retCode <> 0 Then
-            CTLMessageBox(IntPtr.Zero, "BT_Deinitialize is" & vbLf & "failed", "DTX5VDemoVB", 1)
+            CTLMessageBox(IntPtr.Zero, sERRMSG_BT_DEINIT, sNTFMSG_TITLE, CTL_M_OK)
         End If
 
         CTLUndispWaitCursor()
@@ -508,7 +505,7 @@ ExitFunc:
         CTLUndispWaitCursor()
         retCode = BTLib_DeInitialize()
         If retCode <> 0 Then
-            CTLMessageBox(IntPtr.Zero, "BT_Deinitialize is" & vbLf & "failed", "DTX5VDemoVB", 1)
+            CTLMessageBox(IntPtr.Zero, sERRMSG_BT_DEINIT, sNTFMSG_TITLE, CTL_M_OK)
         End If
         Me.Update()
         Return (False)
@@ -518,24 +515,20 @@ ExitFunc:
     ' proc for Upload
     '
     Private Function proc_btnUpload() As Boolean
-        Dim stDataFile As String = "\Program Files\DTX5VDemoVB\stock\StockData.txt"
+        Dim stDataFile As String = sSTOCKFOLDERPATH & "\" & sSTOCKFILENAME
 
         ' The confirmation comes before the file check, so cancelling never reports missing data.
         If CTLMessageBox(System.IntPtr.Zero, _
-                        "Please start Link" & vbLf & _
-                        "Manager in LMWIN" & vbLf & _
-                        " on PC." & vbLf & _
-                        "Then put DT-X5 on" & vbLf & _
-                        "cradle.", _
-                        "DTX5VDemoVB", _
-                        4) = 103 Then
+                        sNTFMSG_COM_PREPARE, _
+                        sNTFMSG_TITLE, _
+                        CTL_M_YESNO) = CTL_I_NO Then
             Return False
         End If
         If Not System.IO.File.Exists(stDataFile) Then
             CTLMessageBox(System.IntPtr.Zero, _
-                            "Inventory Data does " & vbLf & "not exist.", _
-                            "DTX5VDemoVB", _
-                            1)
+                            sNTFMSG_INV_NOTEXIST, _
+                            sNTFMSG_TITLE, _
+                            CTL_M_OK)
             Return False
         End If
         ExecFLCE()          'Exec transmit

@@ -40,7 +40,7 @@ Module modConst
     Public Const sNTFMSG_DVIEW_SAVE As String = "Overwrite the exist" & vbLf & "ing data file?"
     Public Const sNTFMSG_CONF_UPLD As String = "Uploading inventory" & vbLf & "data to Server"
     Public Const sNTFMSG_INV_NOTEXIST As String = "Inventory Data does " & vbLf & "not exist."
-    Public Const sNTFMSG_INVUPLDSECCESS As String = "Uploading inventory data" & vbLf & "succeed."
+    Public Const sNTFMSG_INVUPLDSUCCESS As String = "Uploading inventory data" & vbLf & "succeed."
     Public Const sNTFMSG_COM_PREPARE As String = "Please start Link" & vbLf & "Manager in LMWIN" & vbLf & " on PC." & vbLf & "Then put DT-X5 on" & vbLf & "cradle."
     Public Const sNTFMSG_INVENTORYDEL As String = "Are you sure to Delete " & vbLf & "inventory data?"
     Public Const sNTFMSG_SRCH_NORESULT As String = "No search result is" & vbLf & " retrieved."
