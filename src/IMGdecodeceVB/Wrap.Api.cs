@@ -71,7 +71,7 @@ namespace IMGdecodeceVB
                 #region others
 
                 [DllImport("IMGdecodece", CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
-                public static extern int IMGCaptureSign(Byte[] pImg_data, int dwAspectRatio, int nOffsetX, int nOffsetY, int dwWidth, int dwHeight, int nResolutiono, int dwFormat);
+                public static extern int IMGCaptureSign(Byte[] pImg_data, int dwAspectRatio, int nOffsetX, int nOffsetY, int dwWidth, int dwHeight, int nResolution, int dwFormat);
                 [DllImport("IMGdecodece", CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
                 public static extern int IMGGetPrintWeight(ref int pPrintWeight);
                 [DllImport("IMGdecodece", CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
@@ -142,7 +142,7 @@ namespace IMGdecodeceVB
                 [DllImport("IMGdecodece", CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
                 public static extern int IMGGetCode11(ref int pEnabled, ref int pMinLength, ref int pMaxLength, ref int pTwoCheckDigits);
                 [DllImport("IMGdecodece", CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
-                public static extern int IMGSetCode11(bool bEnabled, int dwMinLength, int dwMaxLength, bool pTwoCheckDigits);
+                public static extern int IMGSetCode11(bool bEnabled, int dwMinLength, int dwMaxLength, bool bTwoCheckDigits);
 
                 #endregion
                 #region Code128
@@ -158,7 +158,7 @@ namespace IMGdecodeceVB
                 [DllImport("IMGdecodece", CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
                 public static extern int IMGGetCode39(ref int pEnabled, ref int pMinLength, ref int pMaxLength, ref int pSSXmit, ref int pCheckCharOn, ref int pXmitCheckChar, ref int pFullAscii, ref int pAppend);
                 [DllImport("IMGdecodece", CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
-                public static extern int IMGSetCode39(bool bEnabled, int dwMinLength, int dwMaxLength, bool bSSXmit, bool bCheckCharOn, bool bXmitCheckChar, bool pFullAscii, bool pAppend);
+                public static extern int IMGSetCode39(bool bEnabled, int dwMinLength, int dwMaxLength, bool bSSXmit, bool bCheckCharOn, bool bXmitCheckChar, bool bFullAscii, bool bAppend);
 
                 #endregion
                 #region Code49
@@ -307,19 +307,19 @@ namespace IMGdecodeceVB
                 /// IMGGetScanMode 
                 ///  	Retrieves the current scan mode
                 /// </summary>
-                /// <param name="pTimeOut">OUT - pointer to a integer variable assigned to store the current scan mode (see enum ScanMode for options)  </param>
+                /// <param name="pScanMode">OUT - pointer to a integer variable assigned to store the current scan mode (see enum ScanMode for options)  </param>
                 /// <returns></returns>
                 [DllImport("IMGdecodece", CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
-                public static extern int IMGGetScanMode(ref int pTimeOut);
+                public static extern int IMGGetScanMode(ref int pScanMode);
 
                 /// <summary>
                 /// IMGSetScanMode 
                 /// 	Sets the scan mode
                 /// </summary>
-                /// <param name="dwTimeOut">IN - Scan mode to be set (see enum ScanMode for options)  </param>
+                /// <param name="dwScanMode">IN - Scan mode to be set (see enum ScanMode for options)  </param>
                 /// <returns></returns>
                 [DllImport("IMGdecodece", CharSet = System.Runtime.InteropServices.CharSet.Ansi, SetLastError = true)]
-                public static extern int IMGSetScanMode(int dwTimeOut);
+                public static extern int IMGSetScanMode(int dwScanMode);
 
                 #endregion
 
@@ -391,41 +391,19 @@ namespace IMGdecodeceVB
             /// </summary>
             public static int IMGInit()
             {
-                int lResult;
-                lResult = dllApi.IMGInit();
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGInit();
             }
             public static int IMGDeinit()
             {
-                int lResult;
-                lResult = dllApi.IMGDeinit();
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGDeinit();
             }
             public static int IMGConnect()
             {
-                int lResult;
-                lResult = dllApi.IMGConnect();
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
-
+                return dllApi.IMGConnect();
             }
             public static int IMGDisconnect()
             {
-                int lResult;
-                lResult = dllApi.IMGDisconnect();
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
-
+                return dllApi.IMGDisconnect();
             }
 
             #endregion
@@ -437,21 +415,11 @@ namespace IMGdecodeceVB
             /// </summary>
             public static int IMGAimerOn(bool bEnable)
             {
-                int lResult;
-                lResult = dllApi.IMGAimerOn(bEnable);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGAimerOn(bEnable);
             }
             public static int IMGIlluminationOn(bool bEnable)
             {
-                int lResult;
-                lResult = dllApi.IMGIlluminationOn(bEnable);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGIlluminationOn(bEnable);
             }
             /// <summary>
             /// pSize goes in and comes back by reference, and its final value is whatever the
@@ -459,13 +427,7 @@ namespace IMGdecodeceVB
             /// </summary>
             public static int IMGGetImage(byte[] pImageBuffer, ref int pSize, int nTop, int nLeft, int nRight, int nBottom, int dwSkip, int dwFormat, int dwWhiteValue)
             {
-                int lResult;
-                lResult = dllApi.IMGGetImage(pImageBuffer, ref pSize, nTop, nLeft, nRight, nBottom, dwSkip, dwFormat, dwWhiteValue);
-                // if API fails, doing nothing now
-
-                {
-                    return lResult;
-                }
+                return dllApi.IMGGetImage(pImageBuffer, ref pSize, nTop, nLeft, nRight, nBottom, dwSkip, dwFormat, dwWhiteValue);
             }
 
             /// <summary>
@@ -474,10 +436,7 @@ namespace IMGdecodeceVB
             /// </summary>
             public static int IMGStartStream(int nLeft, int nTop, int nRight, int nBottom, int dwSkip, int dwFormat)
             {
-                int result;
-                result = dllApi.IMGStartStream(nLeft, nTop, nRight, nBottom, dwSkip, dwFormat);
-                return result;
-
+                return dllApi.IMGStartStream(nLeft, nTop, nRight, nBottom, dwSkip, dwFormat);
             }
 
             /// <summary>
@@ -486,49 +445,29 @@ namespace IMGdecodeceVB
             /// </summary>
             public static int IMGGetStreamData(byte[] pImageBuffer, ref int pSize)
             {
-                int result;
-                result = dllApi.IMGGetStreamData(pImageBuffer, ref pSize);
-                return result;
+                return dllApi.IMGGetStreamData(pImageBuffer, ref pSize);
             }
 
             public static int IMGStopStream()
             {
-                int result;
-                result = dllApi.IMGStopStream();
-                return result;
-
+                return dllApi.IMGStopStream();
             }
 
             /// <summary>
             /// The parameters match the IntellImgDesc_t fields in order: aspect ratio, offsets,
             /// width, height, resolution and format.
             /// </summary>
-            public static int IMGCaptureSign(Byte[] pImg_data, int dwAspectRatio, int nOffsetX, int nOffsetY, int dwWidth, int dwHeight, int nResolutiono, int dwFormat)
+            public static int IMGCaptureSign(Byte[] pImg_data, int dwAspectRatio, int nOffsetX, int nOffsetY, int dwWidth, int dwHeight, int nResolution, int dwFormat)
             {
-                int lResult;
-                lResult = dllApi.IMGCaptureSign(pImg_data, dwAspectRatio, nOffsetX, nOffsetY, dwWidth, dwHeight, nResolutiono, dwFormat);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGCaptureSign(pImg_data, dwAspectRatio, nOffsetX, nOffsetY, dwWidth, dwHeight, nResolution, dwFormat);
             }
             public static int IMGGetPrintWeight(ref int pPrintWeight)
             {
-                int lResult;
-                lResult = dllApi.IMGGetPrintWeight(ref pPrintWeight);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGGetPrintWeight(ref pPrintWeight);
             }
             public static int IMGSetPrintWeight(int dwPrintWeight)
             {
-                int lResult;
-                lResult = dllApi.IMGSetPrintWeight(dwPrintWeight);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetPrintWeight(dwPrintWeight);
             }
 
             #endregion
@@ -552,12 +491,7 @@ namespace IMGdecodeceVB
                 // The call blocks until a decode ends or dwTime runs out, and 0 waits with no
                 // limit. ptcMessage must be allocated by the caller with at least
                 // Def.MAX_MESSAGE_LENGTH elements.
-                int lResult;
-                lResult = dllApi.IMGWaitForDecode(dwTime, ptcMessage, ref ptcCodeID, ref ptcAimID, ref ptcSymModifier, ref pLength, fpCallBack); /*OUT PAyload, OUT Symbology Identifier*/
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGWaitForDecode(dwTime, ptcMessage, ref ptcCodeID, ref ptcAimID, ref ptcSymModifier, ref pLength, fpCallBack); /*OUT PAyload, OUT Symbology Identifier*/
             }
             /// <summary>
             /// This is the raw form: pbyMessage receives bytes instead of chars, and the other out
@@ -565,112 +499,58 @@ namespace IMGdecodeceVB
             /// </summary>
             public static int IMGWaitForDecodeRaw(int dwTime, byte[] pbyMessage, ref  char ptcCodeID, ref char ptcAimID, ref char ptcSymModifier, ref int pLength, IntPtr fpCallBack)
             {
-                int lResult;
-
-                lResult = dllApi.IMGWaitForDecodeRaw(dwTime, pbyMessage, ref ptcCodeID, ref ptcAimID, ref ptcSymModifier, ref pLength, fpCallBack);            // OUT PAyload, OUT Symbology Identifier
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGWaitForDecodeRaw(dwTime, pbyMessage, ref ptcCodeID, ref ptcAimID, ref ptcSymModifier, ref pLength, fpCallBack);            // OUT PAyload, OUT Symbology Identifier
             }
             /// <summary>
             /// All three values are written back by reference, including the separator char.
             /// </summary>
             public static int IMGGetDecodeMode(ref int pMode, ref int pNum, ref char ptcSeparator)
             {
-                int lResult;
-                lResult = dllApi.IMGGetDecodeMode(ref pMode, ref pNum, ref ptcSeparator);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
-
+                return dllApi.IMGGetDecodeMode(ref pMode, ref pNum, ref ptcSeparator);
             }
             /// <summary>
             /// dwMode takes one of the Def.IMG_DECODEMODE_* values.
             /// </summary>
             public static int IMGSetDecodeMode(int dwMode, int dwNum, char tcSeparator)
             {
-                int lResult;
-                lResult = dllApi.IMGSetDecodeMode(dwMode, dwNum, tcSeparator);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
-
+                return dllApi.IMGSetDecodeMode(dwMode, dwNum, tcSeparator);
             }
             #endregion
 
             #region LED, Buzzer, Vibrator
             public static int IMGGetLED(ref int pLED)
             {
-                int lResult;
-
-                lResult = dllApi.IMGGetLED(ref pLED);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGGetLED(ref pLED);
             }
             /// <summary>
             /// dwLED takes one of Def.IMG_LEDOFF, IMG_LEDEROF or IMG_LEDON.
             /// </summary>
             public static int IMGSetLED(int dwLED)
             {
-                int lResult;
-
-                lResult = dllApi.IMGSetLED(dwLED);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetLED(dwLED);
             }
             public static int IMGGetBuzzer(ref int pBuzzer)
             {
-                int lResult;
-
-                lResult = dllApi.IMGGetBuzzer(ref pBuzzer);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGGetBuzzer(ref pBuzzer);
             }
             /// <summary>
             /// dwBuzzer takes Def.IMG_BUZOFF or IMG_BUZON.
             /// </summary>
             public static int IMGSetBuzzer(int dwBuzzer)
             {
-                int lResult;
-
-                lResult = dllApi.IMGSetBuzzer(dwBuzzer);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetBuzzer(dwBuzzer);
             }
 
             public static int IMGGetVibrator(ref int pVibrator)
             {
-                int lResult;
-
-                lResult = dllApi.IMGGetVibrator(ref pVibrator);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGGetVibrator(ref pVibrator);
             }
             /// <summary>
             /// dwVibrator takes Def.IMG_VIBOFF or IMG_VIBON.
             /// </summary>
             public static int IMGSetVibrator(int dwVibrator)
             {
-                int lResult;
-
-                lResult = dllApi.IMGSetVibrator(dwVibrator);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetVibrator(dwVibrator);
             }
 
             #endregion
@@ -690,16 +570,12 @@ namespace IMGdecodeceVB
                 tempVar = (pEnabled == true ? -1 : 0);
                 lResult = dllApi.IMGGetISBT(ref tempVar);
                 // if API fails, doing nothing now
-                {
-                    {
-                        // Any value other than zero counts as true, so both 1 and -1 come back as
-                        // true.
-                        pEnabled = (tempVar != 0);
-                        // The out flag is written back whatever lResult is. On failure it holds
-                        // either the seed value or whatever the native call left in it.
-                        return lResult;
-                    }
-                }
+                // Any value other than zero counts as true, so both 1 and -1 come back as
+                // true.
+                pEnabled = (tempVar != 0);
+                // The out flag is written back whatever lResult is. On failure it holds
+                // either the seed value or whatever the native call left in it.
+                return lResult;
             }
 
             /// <summary>
@@ -707,13 +583,7 @@ namespace IMGdecodeceVB
             /// </summary>
             public static int IMGSetISBT(ref bool pEnabled)
             {
-                int lResult;
-                lResult = dllApi.IMGSetISBT(pEnabled);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
-
+                return dllApi.IMGSetISBT(pEnabled);
             }
             #endregion
 
@@ -735,26 +605,19 @@ namespace IMGdecodeceVB
                 tempVarpXmitCheckChar = (pXmitCheckChar == true ? -1 : 0);
                 lResult = dllApi.IMGGetCodabar(ref tempVarpEnabled, ref tempVarpMinLength, ref tempVarpMaxLength, ref tempVarpSSXmit, ref tempVarpCheckCharOn, ref tempVarpXmitCheckChar);
                 // if API fails, doing nothing now
-                {
-                    // The copy-back happens even when lResult is a failure code, so callers must
-                    // check the return before trusting the outputs.
-                    pEnabled = (tempVarpEnabled != 0);
-                    pMinLength = tempVarpMinLength;
-                    pMaxLength = tempVarpMaxLength;
-                    pSSXmit = (tempVarpSSXmit != 0);
-                    pCheckCharOn = (tempVarpCheckCharOn != 0);
-                    pXmitCheckChar = (tempVarpXmitCheckChar != 0);
-                    return lResult;
-                }
+                // The copy-back happens even when lResult is a failure code, so callers must
+                // check the return before trusting the outputs.
+                pEnabled = (tempVarpEnabled != 0);
+                pMinLength = tempVarpMinLength;
+                pMaxLength = tempVarpMaxLength;
+                pSSXmit = (tempVarpSSXmit != 0);
+                pCheckCharOn = (tempVarpCheckCharOn != 0);
+                pXmitCheckChar = (tempVarpXmitCheckChar != 0);
+                return lResult;
             }
             public static int IMGSetCodabar(bool bEnabled, int dwMinLength, int dwMaxLength, bool bSSXmit, bool bCheckCharOn, bool bXmitCheckChar)
             {
-                int lResult;
-                lResult = dllApi.IMGSetCodabar(bEnabled, dwMinLength, dwMaxLength, bSSXmit, bCheckCharOn, bXmitCheckChar);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetCodabar(bEnabled, dwMinLength, dwMaxLength, bSSXmit, bCheckCharOn, bXmitCheckChar);
             }
             #endregion
 
@@ -770,20 +633,12 @@ namespace IMGdecodeceVB
 
                 lResult = dllApi.IMGGetCodablock(ref tempVarpEnabled, ref pMinLength, ref pMaxLength);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                return lResult;
             }
             public static int IMGSetCodablock(bool bEnabled, int dwMinLength, int dwMaxLength)
             {
-                int lResult;
-
-                lResult = dllApi.IMGSetCodablock(bEnabled, dwMinLength, dwMaxLength);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetCodablock(bEnabled, dwMinLength, dwMaxLength);
             }
             #endregion
 
@@ -802,22 +657,15 @@ namespace IMGdecodeceVB
                 tempVarpTwoCheckDigits = (pTwoCheckDigits == true ? -1 : 0);
                 lResult = dllApi.IMGGetCode11(ref tempVarpEnabled, ref tempVarpMinLength, ref tempVarpMaxLength, ref tempVarpTwoCheckDigits);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    pMinLength = tempVarpMinLength;
-                    pMaxLength = tempVarpMaxLength;
-                    pTwoCheckDigits = (tempVarpTwoCheckDigits != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                pMinLength = tempVarpMinLength;
+                pMaxLength = tempVarpMaxLength;
+                pTwoCheckDigits = (tempVarpTwoCheckDigits != 0);
+                return lResult;
             }
-            public static int IMGSetCode11(bool bEnabled, int dwMinLength, int dwMaxLength, bool pTwoCheckDigits)
+            public static int IMGSetCode11(bool bEnabled, int dwMinLength, int dwMaxLength, bool bTwoCheckDigits)
             {
-                int lResult;
-                lResult = dllApi.IMGSetCode11(bEnabled, dwMinLength, dwMaxLength, pTwoCheckDigits);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetCode11(bEnabled, dwMinLength, dwMaxLength, bTwoCheckDigits);
             }
             #endregion
 
@@ -828,19 +676,12 @@ namespace IMGdecodeceVB
                 int tempVarpEnabled = (pEnabled == true ? -1 : 0);
                 lResult = dllApi.IMGGetCode128(ref tempVarpEnabled, ref pMinLength, ref pMaxLength);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                return lResult;
             }
             public static int IMGSetCode128(bool bEnabled, int dwMinLength, int dwMaxLength)
             {
-                int lResult;
-                lResult = dllApi.IMGSetCode128(bEnabled, dwMinLength, dwMaxLength);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetCode128(bEnabled, dwMinLength, dwMaxLength);
             }
             #endregion
 
@@ -863,26 +704,19 @@ namespace IMGdecodeceVB
                 tempVarpAppend = (pAppend == true ? -1 : 0);
                 lResult = dllApi.IMGGetCode39(ref tempVarpEnabled, ref tempVarpMinLength, ref tempVarpMaxLength, ref tempVarpSSXmit, ref tempVarpCheckCharOn, ref tempVarpXmitCheckChar, ref tempVarpFullAscii, ref tempVarpAppend);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    pMinLength = tempVarpMinLength;
-                    pMaxLength = tempVarpMaxLength;
-                    pSSXmit = (tempVarpSSXmit != 0);
-                    pCheckCharOn = (tempVarpCheckCharOn != 0);
-                    pXmitCheckChar = (tempVarpXmitCheckChar != 0);
-                    pFullAscii = (tempVarpFullAscii != 0);
-                    pAppend = (tempVarpAppend != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                pMinLength = tempVarpMinLength;
+                pMaxLength = tempVarpMaxLength;
+                pSSXmit = (tempVarpSSXmit != 0);
+                pCheckCharOn = (tempVarpCheckCharOn != 0);
+                pXmitCheckChar = (tempVarpXmitCheckChar != 0);
+                pFullAscii = (tempVarpFullAscii != 0);
+                pAppend = (tempVarpAppend != 0);
+                return lResult;
             }
             public static int IMGSetCode39(bool bEnabled, int dwMinLength, int dwMaxLength, bool bSSXmit, bool bCheckCharOn, bool bXmitCheckChar, bool bFullAscii, bool bAppend)
             {
-                int lResult;
-                lResult = dllApi.IMGSetCode39(bEnabled, dwMinLength, dwMaxLength, bSSXmit, bCheckCharOn, bXmitCheckChar, bFullAscii, bAppend);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetCode39(bEnabled, dwMinLength, dwMaxLength, bSSXmit, bCheckCharOn, bXmitCheckChar, bFullAscii, bAppend);
             }
             #endregion
 
@@ -897,19 +731,12 @@ namespace IMGdecodeceVB
                 int tempVarpEnabled = (pEnabled == true ? -1 : 0);
                 lResult = dllApi.IMGGetCode49(ref tempVarpEnabled, ref pMinLength, ref pMaxLength);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                return lResult;
             }
             public static int IMGSetCode49(bool bEnabled, int dwMinLength, int dwMaxLength)
             {
-                int lResult;
-                lResult = dllApi.IMGSetCode49(bEnabled, dwMinLength, dwMaxLength);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetCode49(bEnabled, dwMinLength, dwMaxLength);
             }
 
             /// <summary>
@@ -922,20 +749,13 @@ namespace IMGdecodeceVB
                 int tempVarpEnabled = (pEnabled == true ? -1 : 0);
                 lResult = dllApi.IMGGetTLC39(ref tempVarpEnabled);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                return lResult;
             }
 
             public static int IMGSetTLC39(bool bEnabled)
             {
-                int lResult;
-                lResult = dllApi.IMGSetTLC39(bEnabled);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetTLC39(bEnabled);
             }
             #endregion
 
@@ -946,19 +766,12 @@ namespace IMGdecodeceVB
                 int tempVarpEnabled = (pEnabled == true ? -1 : 0);
                 lResult = dllApi.IMGGetCode93(ref tempVarpEnabled, ref pMinLength, ref pMaxLength);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                return lResult;
             }
             public static int IMGSetCode93(bool bEnabled, int dwMinLength, int dwMaxLength)
             {
-                int lResult;
-                lResult = dllApi.IMGSetCode93(bEnabled, dwMinLength, dwMaxLength);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetCode93(bEnabled, dwMinLength, dwMaxLength);
             }
             #endregion
 
@@ -977,22 +790,15 @@ namespace IMGdecodeceVB
                 tempVarpCompositeOnUpcEan = (pCompositeOnUpcEan == true ? -1 : 0);
                 lResult = dllApi.IMGGetComposite(ref tempVarpEnabled, ref tempVarpMinLength, ref tempVarpMaxLength, ref tempVarpCompositeOnUpcEan);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    pMinLength = tempVarpMinLength;
-                    pMaxLength = tempVarpMaxLength;
-                    pCompositeOnUpcEan = (tempVarpCompositeOnUpcEan != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                pMinLength = tempVarpMinLength;
+                pMaxLength = tempVarpMaxLength;
+                pCompositeOnUpcEan = (tempVarpCompositeOnUpcEan != 0);
+                return lResult;
             }
             public static int IMGSetComposite(bool bEnabled, int dwMinLength, int dwMaxLength, bool bCompositeOnUpcEan)
             {
-                int lResult;
-                lResult = dllApi.IMGSetComposite(bEnabled, dwMinLength, dwMaxLength, bCompositeOnUpcEan);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetComposite(bEnabled, dwMinLength, dwMaxLength, bCompositeOnUpcEan);
             }
             #endregion
 
@@ -1012,24 +818,17 @@ namespace IMGdecodeceVB
                 tempVarpAddenda5Digit = (pAddenda5Digit == true ? -1 : 0);
                 lResult = dllApi.IMGGetEAN13(ref tempVarpEnabled, ref tempVarpXmitCheckChar, ref tempVarpAddendaReq, ref tempVarpAddendaSeparator, ref tempVarpAddenda2Digit, ref tempVarpAddenda5Digit);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    pXmitCheckChar = (tempVarpXmitCheckChar != 0);
-                    pAddendaReq = (tempVarpAddendaReq != 0);
-                    pAddendaSeparator = (tempVarpAddendaSeparator != 0);
-                    pAddenda2Digit = (tempVarpAddenda2Digit != 0);
-                    pAddenda5Digit = (tempVarpAddenda5Digit != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                pXmitCheckChar = (tempVarpXmitCheckChar != 0);
+                pAddendaReq = (tempVarpAddendaReq != 0);
+                pAddendaSeparator = (tempVarpAddendaSeparator != 0);
+                pAddenda2Digit = (tempVarpAddenda2Digit != 0);
+                pAddenda5Digit = (tempVarpAddenda5Digit != 0);
+                return lResult;
             }
             public static int IMGSetEAN13(bool bEnabled, bool bXmitCheckChar, bool bAddendaReq, bool bAddendaSeparator, bool bAddenda2Digit, bool bAddenda5Digit)
             {
-                int lResult;
-                lResult = dllApi.IMGSetEAN13(bEnabled, bXmitCheckChar, bAddendaReq, bAddendaSeparator, bAddenda2Digit, bAddenda5Digit);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetEAN13(bEnabled, bXmitCheckChar, bAddendaReq, bAddendaSeparator, bAddenda2Digit, bAddenda5Digit);
             }
             #endregion
 
@@ -1049,24 +848,17 @@ namespace IMGdecodeceVB
                 tempVarpAddenda5Digit = (pAddenda5Digit == true ? -1 : 0);
                 lResult = dllApi.IMGGetEAN8(ref tempVarpEnabled, ref tempVarpXmitCheckChar, ref tempVarpAddendaReq, ref tempVarpAddendaSeparator, ref tempVarpAddenda2Digit, ref tempVarpAddenda5Digit);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    pXmitCheckChar = (tempVarpXmitCheckChar != 0);
-                    pAddendaReq = (tempVarpAddendaReq != 0);
-                    pAddendaSeparator = (tempVarpAddendaSeparator != 0);
-                    pAddenda2Digit = (tempVarpAddenda2Digit != 0);
-                    pAddenda5Digit = (tempVarpAddenda5Digit != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                pXmitCheckChar = (tempVarpXmitCheckChar != 0);
+                pAddendaReq = (tempVarpAddendaReq != 0);
+                pAddendaSeparator = (tempVarpAddendaSeparator != 0);
+                pAddenda2Digit = (tempVarpAddenda2Digit != 0);
+                pAddenda5Digit = (tempVarpAddenda5Digit != 0);
+                return lResult;
             }
             public static int IMGSetEAN8(bool bEnabled, bool bXmitCheckChar, bool bAddendaReq, bool bAddendaSeparator, bool bAddenda2Digit, bool bAddenda5Digit)
             {
-                int lResult;
-                lResult = dllApi.IMGSetEAN8(bEnabled, bXmitCheckChar, bAddendaReq, bAddendaSeparator, bAddenda2Digit, bAddenda5Digit);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetEAN8(bEnabled, bXmitCheckChar, bAddendaReq, bAddendaSeparator, bAddenda2Digit, bAddenda5Digit);
             }
             #endregion
 
@@ -1082,19 +874,12 @@ namespace IMGdecodeceVB
 
                 lResult = dllApi.IMGGetIATA(ref tempVarpEnabled, ref pMinLength, ref pMaxLength);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                return lResult;
             }
             public static int IMGSetIATA(bool bEnabled, int dwMinLength, int dwMaxLength)
             {
-                int lResult;
-                lResult = dllApi.IMGSetIATA(bEnabled, dwMinLength, dwMaxLength);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetIATA(bEnabled, dwMinLength, dwMaxLength);
             }
             #endregion
 
@@ -1114,24 +899,16 @@ namespace IMGdecodeceVB
                 tempVarpXmitCheckDigit = (pXmitCheckDigit == true ? -1 : 0);
                 lResult = dllApi.IMGGetITF(ref tempVarpEnabled, ref tempVarpMinLength, ref tempVarpMaxLength, ref tempVarpCheckDigitOn, ref tempVarpXmitCheckDigit);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    pMinLength = tempVarpMinLength;
-                    pMaxLength = tempVarpMaxLength;
-                    pCheckDigitOn = (tempVarpCheckDigitOn != 0);
-                    pXmitCheckDigit = (tempVarpXmitCheckDigit != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                pMinLength = tempVarpMinLength;
+                pMaxLength = tempVarpMaxLength;
+                pCheckDigitOn = (tempVarpCheckDigitOn != 0);
+                pXmitCheckDigit = (tempVarpXmitCheckDigit != 0);
+                return lResult;
             }
             public static int IMGSetITF(bool bEnabled, int dwMinLength, int dwMaxLength, bool bCheckDigitOn, bool bXmitCheckDigit)
             {
-                int lResult;
-
-                lResult = dllApi.IMGSetITF(bEnabled, dwMinLength, dwMaxLength, bCheckDigitOn, bXmitCheckDigit);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetITF(bEnabled, dwMinLength, dwMaxLength, bCheckDigitOn, bXmitCheckDigit);
             }
             #endregion
 
@@ -1142,19 +919,12 @@ namespace IMGdecodeceVB
                 int tempVarpEnabled = (pEnabled == true ? -1 : 0);
                 lResult = dllApi.IMGGetMicroPDF(ref tempVarpEnabled, ref pMinLength, ref pMaxLength);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                return lResult;
             }
             public static int IMGSetMicroPDF(bool bEnabled, int dwMinLength, int dwMaxLength)
             {
-                int lResult;
-                lResult = dllApi.IMGSetMicroPDF(bEnabled, dwMinLength, dwMaxLength);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetMicroPDF(bEnabled, dwMinLength, dwMaxLength);
             }
             #endregion
 
@@ -1172,22 +942,15 @@ namespace IMGdecodeceVB
                 tempVarpXmitCheckChar = (pXmitCheckChar == true ? -1 : 0);
                 lResult = dllApi.IMGGetMSI(ref tempVarpEnabled, ref tempVarpMinLength, ref tempVarpMaxLength, ref tempVarpXmitCheckChar);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    pMinLength = tempVarpMinLength;
-                    pMaxLength = tempVarpMaxLength;
-                    pXmitCheckChar = (tempVarpXmitCheckChar != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                pMinLength = tempVarpMinLength;
+                pMaxLength = tempVarpMaxLength;
+                pXmitCheckChar = (tempVarpXmitCheckChar != 0);
+                return lResult;
             }
             public static int IMGSetMSI(bool bEnabled, int dwMinLength, int dwMaxLength, bool bXmitCheckChar)
             {
-                int lResult;
-                lResult = dllApi.IMGSetMSI(bEnabled, dwMinLength, dwMaxLength, bXmitCheckChar);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetMSI(bEnabled, dwMinLength, dwMaxLength, bXmitCheckChar);
             }
             #endregion
 
@@ -1198,20 +961,12 @@ namespace IMGdecodeceVB
                 int tempVarpEnabled = (pEnabled == true ? -1 : 0);
                 lResult = dllApi.IMGGetPDF417(ref tempVarpEnabled, ref pMinLength, ref pMaxLength);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                return lResult;
             }
             public static int IMGSetPDF417(bool bEnabled, int dwMinLength, int dwMaxLength)
             {
-                int lResult;
-
-                lResult = dllApi.IMGSetPDF417(bEnabled, dwMinLength, dwMaxLength);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetPDF417(bEnabled, dwMinLength, dwMaxLength);
             }
             #endregion
 
@@ -1222,19 +977,12 @@ namespace IMGdecodeceVB
                 int tempVarpEnabled = (pEnabled == true ? -1 : 0);
                 lResult = dllApi.IMGGetRSS(ref tempVarpEnabled, ref pMinLength, ref pMaxLength);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                return lResult;
             }
             public static int IMGSetRSS(bool bEnabled, int dwMinLength, int dwMaxLength)
             {
-                int lResult;
-                lResult = dllApi.IMGSetRSS(bEnabled, dwMinLength, dwMaxLength);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetRSS(bEnabled, dwMinLength, dwMaxLength);
             }
             #endregion
 
@@ -1256,25 +1004,18 @@ namespace IMGdecodeceVB
                 tempVarpXmitNumSys = (pXmitNumSys == true ? -1 : 0);
                 lResult = dllApi.IMGGetUPCA(ref tempVarpEnabled, ref tempVarpXmitCheckDigit, ref tempVarpAddendaReq, ref tempVarpAddendaSeparator, ref tempVarpAddenda2Digit, ref tempVarpAddenda5Digit, ref tempVarpXmitNumSys);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    pXmitCheckDigit = (tempVarpXmitCheckDigit != 0);
-                    pAddendaReq = (tempVarpAddendaReq != 0);
-                    pAddendaSeparator = (tempVarpAddendaSeparator != 0);
-                    pAddenda2Digit = (tempVarpAddenda2Digit != 0);
-                    pAddenda5Digit = (tempVarpAddenda5Digit != 0);
-                    pXmitNumSys = (tempVarpXmitNumSys != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                pXmitCheckDigit = (tempVarpXmitCheckDigit != 0);
+                pAddendaReq = (tempVarpAddendaReq != 0);
+                pAddendaSeparator = (tempVarpAddendaSeparator != 0);
+                pAddenda2Digit = (tempVarpAddenda2Digit != 0);
+                pAddenda5Digit = (tempVarpAddenda5Digit != 0);
+                pXmitNumSys = (tempVarpXmitNumSys != 0);
+                return lResult;
             }
             public static int IMGSetUPCA(bool bEnabled, bool bXmitCheckDigit, bool bAddendaReq, bool bAddendaSeparator, bool bAddenda2Digit, bool bAddenda5Digit, bool bXmitNumSys)
             {
-                int lResult;
-                lResult = dllApi.IMGSetUPCA(bEnabled, bXmitCheckDigit, bAddendaReq, bAddendaSeparator, bAddenda2Digit, bAddenda5Digit, bXmitNumSys);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetUPCA(bEnabled, bXmitCheckDigit, bAddendaReq, bAddendaSeparator, bAddenda2Digit, bAddenda5Digit, bXmitNumSys);
             }
             #endregion
 
@@ -1296,66 +1037,38 @@ namespace IMGdecodeceVB
                 tempVarpExpandVersionE = (pExpandVersionE == true ? -1 : 0);
                 lResult = dllApi.IMGGetUPCE(ref tempVarpEnabled, ref tempVarpXmitCheckDigit, ref tempVarpAddendaReq, ref tempVarpAddendaSeparator, ref tempVarpAddenda2Digit, ref tempVarpAddenda5Digit, ref tempVarpXmitNumSys, ref tempVarpExpandVersionE);
                 // if API fails, doing nothing now
-                {
-                    pEnabled = (tempVarpEnabled != 0);
-                    pXmitCheckDigit = (tempVarpXmitCheckDigit != 0);
-                    pAddendaReq = (tempVarpAddendaReq != 0);
-                    pAddendaSeparator = (tempVarpAddendaSeparator != 0);
-                    pAddenda2Digit = (tempVarpAddenda2Digit != 0);
-                    pAddenda5Digit = (tempVarpAddenda5Digit != 0);
-                    pXmitNumSys = (tempVarpXmitNumSys != 0);
-                    pExpandVersionE = (tempVarpExpandVersionE != 0);
-                    return lResult;
-                }
+                pEnabled = (tempVarpEnabled != 0);
+                pXmitCheckDigit = (tempVarpXmitCheckDigit != 0);
+                pAddendaReq = (tempVarpAddendaReq != 0);
+                pAddendaSeparator = (tempVarpAddendaSeparator != 0);
+                pAddenda2Digit = (tempVarpAddenda2Digit != 0);
+                pAddenda5Digit = (tempVarpAddenda5Digit != 0);
+                pXmitNumSys = (tempVarpXmitNumSys != 0);
+                pExpandVersionE = (tempVarpExpandVersionE != 0);
+                return lResult;
             }
             public static int IMGSetUPCE(bool bEnabled, bool bXmitCheckDigit, bool bAddendaReq, bool bAddendaSeparator, bool bAddenda2Digit, bool bAddenda5Digit, bool bXmitNumSys, bool bExpandVersionE)
             {
-                int lResult;
-                lResult = dllApi.IMGSetUPCE(bEnabled, bXmitCheckDigit, bAddendaReq, bAddendaSeparator, bAddenda2Digit, bAddenda5Digit, bXmitNumSys, bExpandVersionE);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetUPCE(bEnabled, bXmitCheckDigit, bAddendaReq, bAddendaSeparator, bAddenda2Digit, bAddenda5Digit, bXmitNumSys, bExpandVersionE);
             }
             #endregion
             #endregion
             #region Advanced configuration
             public static int IMGGetAimer(ref int pAim)
             {
-                int lResult;
-                lResult = dllApi.IMGGetAimer(ref pAim);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGGetAimer(ref pAim);
             }
             public static int IMGSetAimer(int dwAim)
             {
-                int lResult;
-
-                lResult = dllApi.IMGSetAimer(dwAim);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetAimer(dwAim);
             }
             public static int IMGGetIllumination(ref int pIll)
             {
-                int lResult;
-                lResult = dllApi.IMGGetIllumination(ref pIll);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGGetIllumination(ref pIll);
             }
             public static int IMGSetIllumination(int dwIll)
             {
-                int lResult;
-                lResult = dllApi.IMGSetIllumination(dwIll);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSetIllumination(dwIll);
             }
 
             /// <summary>
@@ -1364,12 +1077,7 @@ namespace IMGdecodeceVB
             /// </summary>
             public static int IMGSaveConfigFile(string pFileName)
             {
-                int lResult;
-                lResult = dllApi.IMGSaveConfigFile(ref pFileName);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGSaveConfigFile(ref pFileName);
             }
 
             /// <summary>
@@ -1378,12 +1086,7 @@ namespace IMGdecodeceVB
             /// </summary>
             public static int IMGLoadConfigFile(string pFileName)
             {
-                int lResult;
-                lResult = dllApi.IMGLoadConfigFile(ref pFileName);
-                // if API fails, doing nothing now
-                {
-                    return lResult;
-                }
+                return dllApi.IMGLoadConfigFile(ref pFileName);
             }
 
             #endregion
@@ -1392,27 +1095,20 @@ namespace IMGdecodeceVB
             /// <summary>
             /// Wrapper class to call the Imager API's 
             /// </summary>
-            /// <param name="pTimeOut">pointer to a integer variable assigned to store the current scan mode  </param>
+            /// <param name="pScanMode">pointer to a integer variable assigned to store the current scan mode  </param>
             /// <returns></returns>
-            public static int IMGGetScanMode(ref int pTimeOut)
+            public static int IMGGetScanMode(ref int pScanMode)
             {
-                // Despite its name, pTimeOut receives the scan mode, a Def.ScanMode value from 0
-                // to 3.
-                int result;
-                result = dllApi.IMGGetScanMode(ref pTimeOut);
-                return result;
+                return dllApi.IMGGetScanMode(ref pScanMode);
             }
             /// <summary>
             /// Wrapper class to call the Imager API's 
             /// </summary>
-            /// <param name="dwTimeOut">IN - Scan mode to be set (see enum ScanMode for options) </param>
+            /// <param name="dwScanMode">IN - Scan mode to be set (see enum ScanMode for options) </param>
             /// <returns></returns>
-            public static int IMGSetScanMode(int dwTimeOut)
+            public static int IMGSetScanMode(int dwScanMode)
             {
-                // Despite its name, dwTimeOut is the scan mode to set, a Def.ScanMode value.
-                int result;
-                result = dllApi.IMGSetScanMode(dwTimeOut);
-                return result;
+                return dllApi.IMGSetScanMode(dwScanMode);
             }
 
             #endregion
@@ -1426,9 +1122,7 @@ namespace IMGdecodeceVB
             public static int IMGStopDecode()
             {
                 // Stops a decode that is still running and returns the native status code.
-                int result;
-                result = dllApi.IMGStopDecode();
-                return result;
+                return dllApi.IMGStopDecode();
             }
             #endregion
 
@@ -1441,10 +1135,8 @@ namespace IMGdecodeceVB
             /// <returns></returns>
             public static int IMGGetImagerAPO(ref int pTimeOut)
             {
-                int result;
                 // The value is in milliseconds, as the native declaration states.
-                result = dllApi.IMGGetImagerAPO(ref pTimeOut);
-                return result;
+                return dllApi.IMGGetImagerAPO(ref pTimeOut);
             }
             /// <summary>
             /// Wrapper class to call the Imager API's 
@@ -1453,9 +1145,7 @@ namespace IMGdecodeceVB
             /// <returns></returns>
             public static int IMGSetImagerAPO(int dwTimeOut)
             {
-                int result;
-                result = dllApi.IMGSetImagerAPO(dwTimeOut);
-                return result;
+                return dllApi.IMGSetImagerAPO(dwTimeOut);
             }
             #endregion
 
@@ -1468,9 +1158,7 @@ namespace IMGdecodeceVB
             /// <returns></returns>
             public static int IMGGetDeliberation(ref int pDeliberateTime)
             {
-                int result;
-                result = dllApi.IMGGetDeliberation(ref pDeliberateTime);
-                return result;
+                return dllApi.IMGGetDeliberation(ref pDeliberateTime);
             }
             /// <summary>
             /// Wrapper class to call the Imager API's 
@@ -1479,11 +1167,9 @@ namespace IMGdecodeceVB
             /// <returns></returns>
             public static int IMGSetDeliberation(int dwDeliberateTime)
             {
-                int result;
                 // The time is in milliseconds and is limited to a multiple of 50 ms, as the native
                 // declaration states.
-                result = dllApi.IMGSetDeliberation(dwDeliberateTime);
-                return result;
+                return dllApi.IMGSetDeliberation(dwDeliberateTime);
             }
             #endregion
             #endregion

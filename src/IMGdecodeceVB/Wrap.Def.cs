@@ -3,7 +3,7 @@ namespace IMGdecodeceVB
     partial class Wrap
     {
         /// <summary>
-        /// Defintions used for the wrapper classes
+        /// Definitions used for the wrapper classes
         /// </summary>
         public class Def
         {
@@ -92,28 +92,28 @@ namespace IMGdecodeceVB
             /// This integer constant is 21, the same number the Symbol enum gives to SYM_UPCE0, so
             /// it does not match SYM_UPCE1 (22).
             /// </summary>
-            public const int SYM_UPCE = 21;
+            public const int SYM_UPCE = (int)Symbol.SYM_UPCE0;
             /// <summary>
             /// ITF shares its AIM letter with Interleaved 2 of 5 and its code ID with SYMID_INT25;
             /// SYM_ITF is 12, the same index as Symbol.SYM_INT25.
             /// </summary>
-            public const char AIMID_ITF = 'I';
-            public const char SYMID_ITF = 'e';
-            public const int SYM_ITF = 12;
+            public const char AIMID_ITF = AIMID_INT25;
+            public const char SYMID_ITF = SYMID_INT25;
+            public const int SYM_ITF = (int)Symbol.SYM_INT25;
             /// <summary>
             /// IATA shares both letters with the IATA25 constants; SYM_IATA is 27, the same index
             /// as Symbol.SYM_IATA25.
             /// </summary>
-            public const char AIMID_IATA = 'R';
-            public const char SYMID_IATA = 'f';
-            public const int SYM_IATA = 27;
+            public const char AIMID_IATA = AIMID_IATA25;
+            public const char SYMID_IATA = SYMID_IATA25;
+            public const int SYM_IATA = (int)Symbol.SYM_IATA25;
 
+            public const int ENGINE_API_RESPONSE_LEN = 1000;
+            public const int MAX_SYMBOLOGIES = 100;
             /// <summary>
             /// MAX_MESSAGE_LENGTH is the smallest size the IMGWaitForDecode documentation allows
             /// for the message array the caller passes in.
             /// </summary>
-            public const int ENGINE_API_RESPONSE_LEN = 1000;
-            public const int MAX_SYMBOLOGIES = 100;
             public const int MAX_MESSAGE_LENGTH = 4096;
 
             /// <summary>
@@ -267,7 +267,7 @@ namespace IMGdecodeceVB
             {
                 /// <summary>
                 /// data is saved in binary format (bits representing monochrome decode shapshot is preceded by HEX representation of the # of bits)
-                /// /// </summary>
+                /// </summary>
                 FF_RAW_BINARY,
                 /// <summary>
                 /// Every pixel is saved in 0-255 scale (uncompressed 8-bit image). All alignment information is lost in this format.

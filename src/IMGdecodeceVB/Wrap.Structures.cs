@@ -133,7 +133,7 @@ namespace IMGdecodeceVB
             public Int32 SpecSaturation;
             public Int32 SpecLimit;
             public Int32 FixedExposure;
-            public Int32 FixedGa;
+            public Int32 FixedGain;
             public Int32 FixedFrameRate;
         }
         #endregion
