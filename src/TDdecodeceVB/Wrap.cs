@@ -378,7 +378,7 @@ public class Wrap
 		public int SpecSaturation;
 		public int SpecLimit;
 		public int FixedExposure;
-		public int FixedGa;
+		public int FixedGain;
 		public int FixedFrameRate;
 	}
 	public enum ExposureMode_t
@@ -452,7 +452,7 @@ public class Wrap
 		[DllImport("IMGdecodece",
 		CharSet=CharSet.Ansi, ExactSpelling=true,
 		SetLastError=true)]
-		public static extern int TDSetPrintWeight(short pnPrintWeight);
+		public static extern int TDSetPrintWeight(short nPrintWeight);
 
 		[DllImport("IMGdecodece",
 		CharSet=CharSet.Ansi, ExactSpelling=true,
@@ -683,7 +683,7 @@ public class Wrap
 		SetLastError=true)]
 		public static extern int TDGetSetupOCR(SetupType_t SetupType, ref OCRMode_t nFont,
 		        [Out] char[] pszTemplate, [Out] char[] pszGroupG, [Out] char[] pszGroupH, [Out] char[] pszCheckChar,
-		        ref OCRDirection_t p6);
+		        ref OCRDirection_t nDirection);
 
 		[DllImport("IMGdecodece",
 		CharSet=CharSet.Ansi, ExactSpelling=true,
@@ -845,7 +845,7 @@ public class Wrap
 		SetLastError=true)]
 		public static extern int TDSetupOCR(OCRMode_t nFont, char[] pszTemplate, 
 		               char[] pszGroupG, char[] pszGroupH,
-		               char[] pszCheckChar, OCRDirection_t SetupType);
+		               char[] pszCheckChar, OCRDirection_t nDirection);
 
 		[DllImport("IMGdecodece",
 		CharSet=CharSet.Ansi, ExactSpelling=true,
@@ -904,7 +904,7 @@ public class Wrap
 		CharSet=CharSet.Ansi, ExactSpelling=true,
 		SetLastError=true)]
 		public static extern int TDMakeImageFile(char[] pFileName, byte[] pBuffer, 
-		               int dwSize, short nwidth, short nHeight, int dwFormat);
+		               int dwSize, short nWidth, short nHeight, int dwFormat);
 
 		[DllImport("IMGdecodece",
 		CharSet=CharSet.Ansi, ExactSpelling=true,
@@ -1042,13 +1042,13 @@ public class Wrap
 			// The current flag is sent in as -1 or 0 because the native side receives a reference
 			// and may read it before writing; any nonzero value that comes back is treated as
 			// true.
-			int pEnabled = pbEnabled ? -1:0;
+			int pfEnabled = pbEnabled ? -1:0;
 
-			int TD_RESULT = dllApi.TDGetDecodeCenteringWindow(SetupType, ref pEnabled, ref pIntersectRect);
+			int TD_RESULT = dllApi.TDGetDecodeCenteringWindow(SetupType, ref pfEnabled, ref pIntersectRect);
 
 			// Conversion back uses "not zero" instead of "equals -1", so a native value of 1 and a
 			// native value of -1 both become true.
-			pbEnabled = pEnabled != 0 ? true:false;
+			pbEnabled = pfEnabled != 0 ? true:false;
 
 			return( TD_RESULT );
 		}
@@ -1065,9 +1065,9 @@ public class Wrap
 			return( TD_RESULT );
 		}
 	
-		public static int TDSetPrintWeight( short pnPrintWeight)
+		public static int TDSetPrintWeight( short nPrintWeight)
 		{
-			int TD_RESULT = dllApi.TDSetPrintWeight( pnPrintWeight);
+			int TD_RESULT = dllApi.TDSetPrintWeight( nPrintWeight);
 			return( TD_RESULT );
 		}
 	
@@ -1120,20 +1120,20 @@ public class Wrap
 			// The native side sees an int array of the same length as the caller's bool array, and
 			// no length check is made against NUM_SYMBOLOGIES or MAX_SYMBOLOGIES, so the caller
 			// must size the array to what the library fills.
-			int[] pbEnabled = new int [pEnabled.Length];
+			int[] pfEnabled = new int [pEnabled.Length];
 			int TD_RESULT;
 
 			// Each bool becomes -1 or 0 before the call, so the native side starts from the
 			// caller's values, not from zeros.
 			for (int i=0; i < pEnabled.Length; i++)
-				pbEnabled[i] = pEnabled[i] ? -1:0;
+				pfEnabled[i] = pEnabled[i] ? -1:0;
 
-			TD_RESULT = dllApi.TDGetSetupAll( SetupType, pbEnabled);
+			TD_RESULT = dllApi.TDGetSetupAll( SetupType, pfEnabled);
 
 			// Results are copied back element by element into the caller's array; a null array
 			// throws NullReferenceException at the Length read, before any native call.
 			for (int i=0; i < pEnabled.Length; i++)
-				pEnabled[i] = pbEnabled[i] != 0 ? true:false;
+				pEnabled[i] = pfEnabled[i] != 0 ? true:false;
 
 			return( TD_RESULT );
 		}
@@ -1221,7 +1221,7 @@ public class Wrap
 			int pfCheckCharOn	 = pbCheckCharOn    ? -1:0;
 			int pfXmitCheckChar	 = pbXmitCheckChar  ? -1:0;
 
-			// The order of the native arguments differs from this method's parameters: the flags
+			// The order of the native arguments differs from TDSetupCode39's: the flags
 			// follow pMaxLength in the order SSXmit, FullAscii, Append, CheckCharOn,
 			// XmitCheckChar, and the extern declaration must keep this order.
 			int TD_RESULT = dllApi.TDGetSetupCode39(SetupType, 
@@ -1938,10 +1938,6 @@ public class Wrap
 			return( TD_RESULT );
 		}
 
-		/// <summary>
-		/// The OCR direction is passed to a native parameter named SetupType, but it holds an
-		/// OCRDirection_t value.
-		/// </summary>
 		public static int TDSetupOCR( OCRMode_t nFont, char[] pszTemplate, 
 		               char[] pszGroupG, char[] pszGroupH,
 		               char[] pszCheckChar, OCRDirection_t nDirection)
@@ -1983,9 +1979,9 @@ public class Wrap
 		/// for the native side to find the end.
 		/// </summary>
 		public static int TDMakeImageFile(char[] pFileName, byte[] pBuffer, 
-		               int dwSize, short nwidth, short nHeight, int dwFormat)
+		               int dwSize, short nWidth, short nHeight, int dwFormat)
 		{
-			int TD_RESULT = dllApi.TDMakeImageFile(pFileName, pBuffer, dwSize, nwidth, nHeight, dwFormat);
+			int TD_RESULT = dllApi.TDMakeImageFile(pFileName, pBuffer, dwSize, nWidth, nHeight, dwFormat);
 			return( TD_RESULT );
 		}
 
@@ -2029,7 +2025,6 @@ public class Wrap
 		/// </summary>
 		public static int TDStartIntellImgXfer(IntellImgDesc_t pImageDesc)
 		{
-		//     Below declaration of pImageDesc[] size should match with IIImgDesc structure.
 			int[] ImageDesc = new int [8];
 			int TD_RESULT; 
 

@@ -46,7 +46,7 @@ public class TDdecodeCe
 	/// treated as valid.
 	/// </summary>
 	[DllImport("IMGdecodece.dll")]
-	public static extern int TDGetImageData(uint wNumberToRead, byte[] pBuffer, ref uint pNumBytesRead);
+	public static extern int TDGetImageData(uint dwNumberToRead, byte[] pBuffer, ref uint pNumBytesRead);
 	/// <summary>
 	/// The file name is marshalled as an ANSI string. dwSize is the number of bytes of pBuffer to
 	/// write.
@@ -194,7 +194,7 @@ public class TDdecodeCe
 	public static extern int TDGetSetupCode128(SetupType_t SetupType, ref int pbEnabled, ref ushort pbMinLength, ref ushort pbMaxLength);
 
 	[DllImport("IMGdecodece.dll")]
-	public static extern int TDGetSetupCode39(SetupType_t SetupType, ref int pbEnabled, ref ushort pbMinLength, ref ushort pbMaxLength, ref int pbSSXmit, ref int pbFullAscii, ref int pbAppend, ref int pnCheckCharOn, ref int pbXmitCheckChar);
+	public static extern int TDGetSetupCode39(SetupType_t SetupType, ref int pbEnabled, ref ushort pbMinLength, ref ushort pbMaxLength, ref int pbSSXmit, ref int pbFullAscii, ref int pbAppend, ref int pbCheckCharOn, ref int pbXmitCheckChar);
 
 	[DllImport("IMGdecodece.dll")]
 	public static extern int TDGetSetupCode49(SetupType_t SetupType, ref int pbEnabled, ref ushort pbMinLength, ref ushort pbMaxLength);
