@@ -1,5 +1,4 @@
 using System;
-using System.Text;
 using System.Runtime.InteropServices;
 
 namespace ObrLibVB
@@ -16,110 +15,62 @@ namespace ObrLibVB
         //Common API
         public static int OBROpen(IntPtr hWnd, int dwMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBROpen(hWnd, dwMode);
-
-            return iRtnVal;
+            return dllApi.OBROpen(hWnd, dwMode);
         }
 
         public static int OBRClose()
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRClose();
-
-            return iRtnVal;
+            return dllApi.OBRClose();
         }
 
         public static int OBRGetLED(ref byte pMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetLED(ref pMode);
-
-            return iRtnVal;
+            return dllApi.OBRGetLED(ref pMode);
         }
 
         public static int OBRSetLED(byte byMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetLED(byMode);
-
-            return iRtnVal;
+            return dllApi.OBRSetLED(byMode);
         }
 
         public static int OBRGetBuzzer(ref byte pMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetBuzzer(ref pMode);
-
-            return iRtnVal;
+            return dllApi.OBRGetBuzzer(ref pMode);
         }
 
         public static int OBRSetBuzzer(byte byMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetBuzzer(byMode);
-
-            return iRtnVal;
+            return dllApi.OBRSetBuzzer(byMode);
         }
 
         public static int OBRGetVibrator(ref int pMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetVibrator(ref pMode);
-
-            return iRtnVal;
+            return dllApi.OBRGetVibrator(ref pMode);
         }
 
         public static int OBRSetVibrator(int dwMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetVibrator(dwMode);
-
-            return iRtnVal;
+            return dllApi.OBRSetVibrator(dwMode);
         }
 
         public static int OBRGetSwing(ref int pMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetSwing(ref pMode);
-
-            return iRtnVal;
+            return dllApi.OBRGetSwing(ref pMode);
         }
 
         public static int OBRSetSwing(int dwMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetSwing(dwMode);
-
-            return iRtnVal;
+            return dllApi.OBRSetSwing(dwMode);
         }
 
         public static int OBRGetFocus(ref int pMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetFocus(ref pMode);
-
-            return iRtnVal;
+            return dllApi.OBRGetFocus(ref pMode);
         }
 
         public static int OBRSetFocus(int dwMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetFocus(dwMode);
-
-            return iRtnVal;
+            return dllApi.OBRSetFocus(dwMode);
         }
 
         /// <summary>
@@ -128,11 +79,7 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRGetScanningNotification(ref int pMode, ref IntPtr hWnd)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetScanningNotification(ref pMode, ref hWnd);
-
-            return iRtnVal;
+            return dllApi.OBRGetScanningNotification(ref pMode, ref hWnd);
         }
 
         /// <summary>
@@ -141,38 +88,22 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRSetScanningNotification(int dwMode, IntPtr hWnd)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetScanningNotification(dwMode, hWnd);
-
-            return iRtnVal;
+            return dllApi.OBRSetScanningNotification(dwMode, hWnd);
         }
 
         public static int OBRGetLastEventStatus(ref int pStatus)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetLastEventStatus(ref pStatus);
-
-            return iRtnVal;
+            return dllApi.OBRGetLastEventStatus(ref pStatus);
         }
 
         public static int OBRGetScanningKey(ref int pKey)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetScanningKey(ref pKey);
-
-            return iRtnVal;
+            return dllApi.OBRGetScanningKey(ref pKey);
         }
 
         public static int OBRSetScanningKey(int dwKey)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetScanningKey(dwKey);
-
-            return iRtnVal;
+            return dllApi.OBRSetScanningKey(dwKey);
         }
 
         /// <summary>
@@ -205,7 +136,6 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRSetAllOptions(M_TBL MTbl)
         {
-            int iRtnVal;
             byte[] ByteBuf = new byte[MTbl.length];
 
             // The table has to be serialised before the native call because the native side reads
@@ -213,27 +143,17 @@ namespace ObrLibVB
             // sent as zero.
             inCall.MTblToByteBuf(MTbl, ByteBuf);
 
-            iRtnVal = dllApi.OBRSetAllOptions(ByteBuf);
-
-            return iRtnVal;
+            return dllApi.OBRSetAllOptions(ByteBuf);
         }
 
         public static int OBRSetDefaultSymbology()
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetDefaultSymbology();
-
-            return iRtnVal;
+            return dllApi.OBRSetDefaultSymbology();
         }
 
         public static int OBRIntLogRequest()
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRIntLogRequest();
-
-            return iRtnVal;
+            return dllApi.OBRIntLogRequest();
         }
 
         /// <summary>
@@ -243,11 +163,7 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRGets(byte[] pData, ref int pCode, ref byte pLength)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGets(pData, ref pCode, ref pLength);
-
-            return iRtnVal;
+            return dllApi.OBRGets(pData, ref pCode, ref pLength);
         }
 
         /// <summary>
@@ -256,146 +172,82 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRGetStat(ref int pSize, ref byte pNum)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetStat(ref pSize, ref pNum);
-
-            return iRtnVal;
+            return dllApi.OBRGetStat(ref pSize, ref pNum);
         }
 
         public static int OBRClearBuff()
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRClearBuff();
-
-            return iRtnVal;
+            return dllApi.OBRClearBuff();
         }
 
         public static int OBRGetBuffType(ref byte pType)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetBuffType(ref pType);
-
-            return iRtnVal;
+            return dllApi.OBRGetBuffType(ref pType);
         }
 
         public static int OBRSetBuffType(byte byType)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetBuffType(byType);
-
-            return iRtnVal;
+            return dllApi.OBRSetBuffType(byType);
         }
 
         public static int OBRGetCheckCounter(ref int pCounter)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetCheckCounter(ref pCounter);
-
-            return iRtnVal;
+            return dllApi.OBRGetCheckCounter(ref pCounter);
         }
 
         public static int OBRSetCheckCounter(int nCounter)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetCheckCounter(nCounter);
-
-            return iRtnVal;
+            return dllApi.OBRSetCheckCounter(nCounter);
         }
 
         public static int OBRGetScanningTimeout(ref int pTime)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetScanningTimeout(ref pTime);
-
-            return iRtnVal;
+            return dllApi.OBRGetScanningTimeout(ref pTime);
         }
 
         public static int OBRSetScanningTimeout(int nTime)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetScanningTimeout(nTime);
-
-            return iRtnVal;
+            return dllApi.OBRSetScanningTimeout(nTime);
         }
 
         public static int OBRGetSuffixChar(ref byte pSuffix)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetSuffixChar(ref pSuffix);
-
-            return iRtnVal;
+            return dllApi.OBRGetSuffixChar(ref pSuffix);
         }
 
         public static int OBRSetSuffixChar(byte bySuffix)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetSuffixChar(bySuffix);
-
-            return iRtnVal;
+            return dllApi.OBRSetSuffixChar(bySuffix);
         }
 
         public static int OBRGetScanningType(ref Byte pType)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetScanningType(ref pType);
-
-            return iRtnVal;
+            return dllApi.OBRGetScanningType(ref pType);
         }
 
         public static int OBRSetScanningType(Byte byType)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetScanningType(byType);
-
-            return iRtnVal;
+            return dllApi.OBRSetScanningType(byType);
         }
 
         public static int OBRGetScanningCounter(ref int pCounter)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetScanningCounter(ref pCounter);
-
-            return iRtnVal;
+            return dllApi.OBRGetScanningCounter(ref pCounter);
         }
 
         public static int OBRSetScanningCounter(int nCounter)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetScanningCounter(nCounter);
-
-            return iRtnVal;
+            return dllApi.OBRSetScanningCounter(nCounter);
         }
 
         public static int OBRGetMultiStepReading(ref byte pMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetMultiStepReading(ref pMode);
-
-            return iRtnVal;
+            return dllApi.OBRGetMultiStepReading(ref pMode);
         }
 
         public static int OBRSetMultiStepReading(byte byMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetMultiStepReading(byMode);
-
-            return iRtnVal;
+            return dllApi.OBRSetMultiStepReading(byMode);
         }
 
         /// <summary>
@@ -404,38 +256,22 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRStartScanning(int dwTimeout)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRStartScanning(dwTimeout);
-
-            return iRtnVal;
+            return dllApi.OBRStartScanning(dwTimeout);
         }
 
         public static int OBRStopScanning()
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRStopScanning();
-
-            return iRtnVal;
+            return dllApi.OBRStopScanning();
         }
 
-        public static int OBRGetScanningCode(ref int pMode)
+        public static int OBRGetScanningCode(ref int pCode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetScanningCode(ref pMode);
-
-            return iRtnVal;
+            return dllApi.OBRGetScanningCode(ref pCode);
         }
 
-        public static int OBRSetScanningCode(int dwMode)
+        public static int OBRSetScanningCode(int dwCode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetScanningCode(dwMode);
-
-            return iRtnVal;
+            return dllApi.OBRSetScanningCode(dwCode);
         }
 
 
@@ -476,9 +312,7 @@ namespace ObrLibVB
             // Visual Basic convention where True is -1. The native side then overwrites it.
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetNW7Option(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            // Any non-zero value returned becomes true. The if/else below sets pEnable to the same
-            // value again.
-            pEnable = iEnable != 0;
+            // Any non-zero value returned becomes true.
 
             if (iEnable == 0)
             {
@@ -501,7 +335,6 @@ namespace ObrLibVB
             // non-zero result reads back as true.
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetWPCAddonOption(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -522,7 +355,6 @@ namespace ObrLibVB
 
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetWPCOption(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -543,7 +375,6 @@ namespace ObrLibVB
 
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetUPCEAddonOption(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -564,7 +395,6 @@ namespace ObrLibVB
 
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetUPCEOption(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -585,7 +415,6 @@ namespace ObrLibVB
 
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetIDFOption(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -606,7 +435,6 @@ namespace ObrLibVB
 
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetITFOption(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -627,7 +455,6 @@ namespace ObrLibVB
 
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetCode93Option(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -648,7 +475,6 @@ namespace ObrLibVB
 
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetCode128Option(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -669,7 +495,6 @@ namespace ObrLibVB
 
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetMSIOption(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -690,7 +515,6 @@ namespace ObrLibVB
 
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetIATAOption(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -711,7 +535,6 @@ namespace ObrLibVB
 
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetRSS14Option(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -732,7 +555,6 @@ namespace ObrLibVB
 
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetRSSLimitedOption(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -753,7 +575,6 @@ namespace ObrLibVB
 
             iEnable = pEnable ? -1 : 0;
             iRtnVal = dllApi.OBRGetRSSExpandedOption(ref iEnable, ref pMin, ref pMax, ref pOutFormat, ref pCheckDigit, ref pCheckChar);
-            pEnable = iEnable != 0;
 
             if (iEnable == 0)
             {
@@ -775,11 +596,7 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRSetCode39Option(byte byEnable, byte byMin, byte byMax, byte byOutFormat, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetCode39Option(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetCode39Option(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
         }
 
         /// <summary>
@@ -788,11 +605,7 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRSetNW7Option(byte byEnable, byte byMin, byte byMax, byte byOutFormat)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetNW7Option(byEnable, byMin, byMax, byOutFormat);
-
-            return iRtnVal;
+            return dllApi.OBRSetNW7Option(byEnable, byMin, byMax, byOutFormat);
         }
 
         /// <summary>
@@ -801,11 +614,7 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRSetWPCAddonOption(byte byEnable, byte byCheckDigit)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetWPCAddonOption(byEnable, byCheckDigit);
-
-            return iRtnVal;
+            return dllApi.OBRSetWPCAddonOption(byEnable, byCheckDigit);
         }
 
         /// <summary>
@@ -814,29 +623,17 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRSetWPCAddonOptionEx(byte byEnable, byte byMin, byte byMax, byte byOutFormat, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetWPCAddonOptionEx(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetWPCAddonOptionEx(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
         }
 
         public static int OBRSetWPCOption(byte byEnable, byte byCheckDigit)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetWPCOption(byEnable, byCheckDigit);
-
-            return iRtnVal;
+            return dllApi.OBRSetWPCOption(byEnable, byCheckDigit);
         }
 
         public static int OBRSetWPCOptionEx(byte byEnable, byte byMin, byte byMax, byte byOutFormat, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetWPCOptionEx(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetWPCOptionEx(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
         }
 
         /// <summary>
@@ -845,56 +642,32 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRSetUPCEAddonOption(byte byEnable, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetUPCEAddonOption(byEnable, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetUPCEAddonOption(byEnable, byCheckDigit, byCheckChar);
         }
 
         public static int OBRSetUPCEAddonOptionEx(byte byEnable, byte byMin, byte byMax, byte byOutFormat, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetUPCEAddonOptionEx(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetUPCEAddonOptionEx(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
         }
 
         public static int OBRSetUPCEOption(byte byEnable, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetUPCEOption(byEnable, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetUPCEOption(byEnable, byCheckDigit, byCheckChar);
         }
 
         public static int OBRSetUPCEOptionEx(byte byEnable, byte byMin, byte byMax, byte byOutFormat, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetUPCEOptionEx(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetUPCEOptionEx(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
         }
 
         public static int OBRSetIDFOption(byte byEnable, byte byMin, byte byMax, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetIDFOption(byEnable, byMin, byMax, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetIDFOption(byEnable, byMin, byMax, byCheckDigit, byCheckChar);
         }
 
         public static int OBRSetITFOption(byte byEnable, byte byMin, byte byMax, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetITFOption(byEnable, byMin, byMax, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetITFOption(byEnable, byMin, byMax, byCheckDigit, byCheckChar);
         }
 
         /// <summary>
@@ -903,11 +676,7 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRSetCode93Option(byte byEnable, byte byMin, byte byMax, byte byCheckDigit)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetCode93Option(byEnable, byMin, byMax, byCheckDigit);
-
-            return iRtnVal;
+            return dllApi.OBRSetCode93Option(byEnable, byMin, byMax, byCheckDigit);
         }
 
         /// <summary>
@@ -915,20 +684,12 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRSetCode128Option(byte byEnable, byte byMin, byte byMax, byte byOutFormat, byte byCheckDigit)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetCode128Option(byEnable, byMin, byMax, byOutFormat, byCheckDigit);
-
-            return iRtnVal;
+            return dllApi.OBRSetCode128Option(byEnable, byMin, byMax, byOutFormat, byCheckDigit);
         }
 
         public static int OBRSetMSIOption(byte byEnable, byte byMin, byte byMax, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetMSIOption(byEnable, byMin, byMax, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetMSIOption(byEnable, byMin, byMax, byCheckDigit, byCheckChar);
         }
 
         /// <summary>
@@ -936,38 +697,22 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRSetIATAOption(byte byEnable, byte byMin, byte byMax, byte byCheckDigit)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetIATAOption(byEnable, byMin, byMax, byCheckDigit);
-
-            return iRtnVal;
+            return dllApi.OBRSetIATAOption(byEnable, byMin, byMax, byCheckDigit);
         }
 
         public static int OBRSetRSS14Option(byte byEnable, byte byMin, byte byMax, byte byOutFormat, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetRSS14Option(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetRSS14Option(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
         }
 
         public static int OBRSetRSSLimitedOption(byte byEnable, byte byMin, byte byMax, byte byOutFormat, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetRSSLimitedOption(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetRSSLimitedOption(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
         }
 
         public static int OBRSetRSSExpandedOption(byte byEnable, byte byMin, byte byMax, byte byOutFormat, byte byCheckDigit, byte byCheckChar)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetRSSExpandedOption(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
-
-            return iRtnVal;
+            return dllApi.OBRSetRSSExpandedOption(byEnable, byMin, byMax, byOutFormat, byCheckDigit, byCheckChar);
         }
 
         /// <summary>
@@ -976,20 +721,12 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRSaveConfigFile()
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSaveConfigFile();
-
-            return iRtnVal;
+            return dllApi.OBRSaveConfigFile();
         }
 
         public static int OBRLoadConfigFile()
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRLoadConfigFile();
-
-            return iRtnVal;
+            return dllApi.OBRLoadConfigFile();
         }
 
         /// <summary>
@@ -998,38 +735,22 @@ namespace ObrLibVB
         /// </summary>
         public static int OBRGetFilterFunction(ref Int32 pMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetFilterFunction(ref pMode);
-
-            return iRtnVal;
+            return dllApi.OBRGetFilterFunction(ref pMode);
         }
 
         public static int OBRSetFilterFunction(Int32 dwMode)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetFilterFunction(dwMode);
-
-            return iRtnVal;
+            return dllApi.OBRSetFilterFunction(dwMode);
         }
 
         public static int OBRGetFilterOnTimer(ref Int32 pTime)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRGetFilterOnTimer(ref pTime);
-
-            return iRtnVal;
+            return dllApi.OBRGetFilterOnTimer(ref pTime);
         }
 
         public static int OBRSetFilterOnTimer(Int32 dwTime)
         {
-            int iRtnVal;
-
-            iRtnVal = dllApi.OBRSetFilterOnTimer(dwTime);
-
-            return iRtnVal;
+            return dllApi.OBRSetFilterOnTimer(dwTime);
         }
 
         /// <summary>
@@ -1232,9 +953,9 @@ namespace ObrLibVB
                 MTbl.Dumy = ByteBuf[iPos];
                 iPos = iPos + 1;
 
-                // Thirteen 32-bit values follow, from cmp_ct to dwDecodeLevel, taking 52 bytes.
-                // The whole table is 4 + (sum of the array lengths) + 8 + 52 bytes. For example,
-                // with arrays totalling 100 bytes the table is 164 bytes, and MTbl.length must be
+                // Twelve 32-bit values follow, from cmp_ct to dwDecodeLevel, taking 48 bytes.
+                // The whole table is 4 + (sum of the array lengths) + 8 + 48 bytes, 152 with the
+                // arrays M_TBL allocates (4 + 90 + 2 + 8 + 48), and MTbl.length must be
                 // at least that.
                 MTbl.cmp_ct = BitConverter.ToInt32(ByteBuf, iPos);
                 iPos = iPos + 4;
@@ -1263,7 +984,7 @@ namespace ObrLibVB
                 iPos = iPos + 4;
                 MTbl.dwDecodeLevel = BitConverter.ToInt32(ByteBuf, iPos);
                 // The final advance leaves iPos at the table size. It is not used afterwards, but
-                // it gives the expected value of MTbl.length when stepping through.
+                // it gives the packed table size when stepping through.
                 iPos = iPos + 4;
             }
         }
@@ -1372,9 +1093,9 @@ namespace ObrLibVB
             [DllImport("ObrLib.dll", ExactSpelling = true, CharSet = CharSet.Ansi, SetLastError = true)]
             public static extern int OBRStopScanning();
             [DllImport("ObrLib.dll", ExactSpelling = true, CharSet = CharSet.Ansi, SetLastError = true)]
-            public static extern int OBRGetScanningCode(ref int pMode);
+            public static extern int OBRGetScanningCode(ref int pCode);
             [DllImport("ObrLib.dll", ExactSpelling = true, CharSet = CharSet.Ansi, SetLastError = true)]
-            public static extern int OBRSetScanningCode(int dwMode);
+            public static extern int OBRSetScanningCode(int dwCode);
 
 
             //Individual Symbology API

@@ -8,7 +8,7 @@ namespace ObrLibVB
     /// </summary>
     public class M_TBL
     {
-        /// <summary>Buffer size in bytes, as the comment in ByteBufToMTbl gives it: 4 + 15 x 6 + 2 + 8 + 52.</summary>
+        /// <summary>Buffer size in bytes: the packed fields take 4 + 15 x 6 + 2 + 8 + 48 = 152; the buffer has 4 bytes to spare.</summary>
         public readonly int length = 156;
 
         public int Code;
