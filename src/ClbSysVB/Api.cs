@@ -143,9 +143,7 @@ namespace ClbSysVB
 		/// </summary>
 		public static bool CLBSetBootableButtons(int dwBootableButtons)
 		{
-			bool CLBSetBootableButtonsRet;
-			CLBSetBootableButtonsRet = dllApi.CLBSetBootableButtons(dwBootableButtons);
-			return CLBSetBootableButtonsRet;
+			return dllApi.CLBSetBootableButtons(dwBootableButtons);
 		}
 		/// <summary>
 		/// pdwBootableButtons is passed by reference, so the native function writes the current
@@ -154,15 +152,11 @@ namespace ClbSysVB
 		/// </summary>
 		public static bool CLBGetBootableButtons(ref int pdwBootableButtons)
 		{
-			bool CLBGetBootableButtonsRet;
-			CLBGetBootableButtonsRet = dllApi.CLBGetBootableButtons(ref pdwBootableButtons);
-			return CLBGetBootableButtonsRet;
+			return dllApi.CLBGetBootableButtons(ref pdwBootableButtons);
 		}
 		public static bool CLBSetOffMaskTime(int dwKey, int dwCard)
 		{
-			bool CLBSetOffMaskTimeRet;
-			CLBSetOffMaskTimeRet = dllApi.CLBSetOffMaskTime(dwKey, dwCard);
-			return CLBSetOffMaskTimeRet;
+			return dllApi.CLBSetOffMaskTime(dwKey, dwCard);
 		}
 		/// <summary>
 		/// Both values come back through the caller's variables in a single call, so they are read
@@ -170,33 +164,23 @@ namespace ClbSysVB
 		/// </summary>
 		public static bool CLBGetOffMaskTime(ref int pdwKey, ref int pdwCard)
 		{
-			bool CLBGetOffMaskTimeRet;
-			CLBGetOffMaskTimeRet = dllApi.CLBGetOffMaskTime(ref pdwKey, ref pdwCard);
-			return CLBGetOffMaskTimeRet;
+			return dllApi.CLBGetOffMaskTime(ref pdwKey, ref pdwCard);
 		}
 		public static bool CLBSetPowerOnKeySenseTime(int dwTime)
 		{
-			bool CLBSetPowerOnKeySenseTimeRet;
-			CLBSetPowerOnKeySenseTimeRet = dllApi.CLBSetPowerOnKeySenseTime(dwTime);
-			return CLBSetPowerOnKeySenseTimeRet;
+			return dllApi.CLBSetPowerOnKeySenseTime(dwTime);
 		}
 		public static bool CLBGetPowerOnKeySenseTime(ref int pdwTime)
 		{
-			bool CLBGetPowerOnKeySenseTimeRet;
-			CLBGetPowerOnKeySenseTimeRet = dllApi.CLBGetPowerOnKeySenseTime(ref pdwTime);
-			return CLBGetPowerOnKeySenseTimeRet;
+			return dllApi.CLBGetPowerOnKeySenseTime(ref pdwTime);
 		}
 		public static bool CLBSetPowerOffKeySenseTime(int dwTime)
 		{
-			bool CLBSetPowerOffKeySenseTimeRet;
-			CLBSetPowerOffKeySenseTimeRet = dllApi.CLBSetPowerOffKeySenseTime(dwTime);
-			return CLBSetPowerOffKeySenseTimeRet;
+			return dllApi.CLBSetPowerOffKeySenseTime(dwTime);
 		}
 		public static bool CLBGetPowerOffKeySenseTime(ref int pdwTime)
 		{
-			bool CLBGetPowerOffKeySenseTimeRet;
-			CLBGetPowerOffKeySenseTimeRet = dllApi.CLBGetPowerOffKeySenseTime(ref pdwTime);
-			return CLBGetPowerOffKeySenseTimeRet;
+			return dllApi.CLBGetPowerOffKeySenseTime(ref pdwTime);
 		}
 		/// <summary>
 		/// Nothing is returned, so the caller cannot tell whether the power-off request was
@@ -208,39 +192,27 @@ namespace ClbSysVB
 		}
 		public static bool CLBDisablePowerOff()
 		{
-			bool CLBDisablePowerOffRet;
-			CLBDisablePowerOffRet = dllApi.CLBDisablePowerOff();
-			return CLBDisablePowerOffRet;
+			return dllApi.CLBDisablePowerOff();
 		}
 		public static bool CLBEnablePowerOff()
 		{
-			bool CLBEnablePowerOffRet;
-			CLBEnablePowerOffRet = dllApi.CLBEnablePowerOff();
-			return CLBEnablePowerOffRet;
+			return dllApi.CLBEnablePowerOff();
 		}
 		public static bool CLBGetPowerOff()
 		{
-			bool CLBGetPowerOffRet;
-			CLBGetPowerOffRet = dllApi.CLBGetPowerOff();
-			return CLBGetPowerOffRet;
+			return dllApi.CLBGetPowerOff();
 		}
 		public static bool CLBAPODisable()
 		{
-			bool CLBAPODisableRet;
-			CLBAPODisableRet = dllApi.CLBAPODisable();
-			return CLBAPODisableRet;
+			return dllApi.CLBAPODisable();
 		}
 		public static bool CLBAPOEnable()
 		{
-			bool CLBAPOEnableRet;
-			CLBAPOEnableRet = dllApi.CLBAPOEnable();
-			return CLBAPOEnableRet;
+			return dllApi.CLBAPOEnable();
 		}
 		public static bool CLBAPOGet()
 		{
-			bool CLBAPOGetRet;
-			CLBAPOGetRet = dllApi.CLBAPOGet();
-			return CLBAPOGetRet;
+			return dllApi.CLBAPOGet();
 		}
 		/// <summary>
 		/// This returns nothing. If the reset happens, code after this call does not get the chance
@@ -252,9 +224,7 @@ namespace ClbSysVB
 		}
 		public static bool CLBSetIndicator(int dwLedMode, int dwTime, int dwOnTime, int dwOffTime)
 		{
-			bool CLBSetIndicatorRet;
-			CLBSetIndicatorRet = dllApi.CLBSetIndicator(dwLedMode, dwTime, dwOnTime, dwOffTime);
-			return CLBSetIndicatorRet;
+			return dllApi.CLBSetIndicator(dwLedMode, dwTime, dwOnTime, dwOffTime);
 		}
 		/// <summary>
 		/// The int return is the native value as is, with no bool success flag. How to read it is
@@ -262,9 +232,7 @@ namespace ClbSysVB
 		/// </summary>
 		public static int CLBGetIndicator()
 		{
-			int CLBGetIndicatorRet;
-			CLBGetIndicatorRet = dllApi.CLBGetIndicator();
-			return CLBGetIndicatorRet;
+			return dllApi.CLBGetIndicator();
 		}
 		/// <summary>
 		/// The timeout is forwarded unchanged, and the int result is the native status value, not a
@@ -272,45 +240,31 @@ namespace ClbSysVB
 		/// </summary>
 		public static int CLBCheckCharger(int time_out)
 		{
-			int CLBCheckChargerRet;
-			CLBCheckChargerRet = dllApi.CLBCheckCharger(time_out);
-			return CLBCheckChargerRet;
+			return dllApi.CLBCheckCharger(time_out);
 		}
 		public static bool CLBWLANDisable()
 		{
-			bool CLBWLANDisableRet;
-			CLBWLANDisableRet = dllApi.CLBWLANDisable();
-			return CLBWLANDisableRet;
+			return dllApi.CLBWLANDisable();
 		}
 		public static bool CLBWLANEnable()
 		{
-			bool CLBWLANEnableRet;
-			CLBWLANEnableRet = dllApi.CLBWLANEnable();
-			return CLBWLANEnableRet;
+			return dllApi.CLBWLANEnable();
 		}
 		public static bool CLBWLANGet()
 		{
-			bool CLBWLANGetRet;
-			CLBWLANGetRet = dllApi.CLBWLANGet();
-			return CLBWLANGetRet;
+			return dllApi.CLBWLANGet();
 		}
 		public static bool CLBSetFnButtons(bool bFnButtons)
 		{
-			bool CLBSetFnButtonsRet;
-			CLBSetFnButtonsRet = dllApi.CLBSetFnButtons(bFnButtons);
-			return CLBSetFnButtonsRet;
+			return dllApi.CLBSetFnButtons(bFnButtons);
 		}
 		public static bool CLBGetFnButtons()
 		{
-			bool CLBGetFnButtonsRet;
-			CLBGetFnButtonsRet = dllApi.CLBGetFnButtons();
-			return CLBGetFnButtonsRet;
+			return dllApi.CLBGetFnButtons();
 		}
 		public static bool CLBSetInputChangeButtons(int dwInputChangeButtons)
 		{
-			bool CLBSetInputChangeButtonsRet;
-			CLBSetInputChangeButtonsRet = dllApi.CLBSetInputChangeButtons(dwInputChangeButtons);
-			return CLBSetInputChangeButtonsRet;
+			return dllApi.CLBSetInputChangeButtons(dwInputChangeButtons);
 		}
 		/// <summary>
 		/// This returns the setting itself as an int, not a bool success flag, unlike most of the
@@ -318,27 +272,19 @@ namespace ClbSysVB
 		/// </summary>
 		public static int CLBGetInputChangeButtons()
 		{
-			int CLBGetInputChangeButtonsRet;
-			CLBGetInputChangeButtonsRet = dllApi.CLBGetInputChangeButtons();
-			return CLBGetInputChangeButtonsRet;
+			return dllApi.CLBGetInputChangeButtons();
 		}
 		public static bool CLBPlayBuzzer(int dwType, int dwHelz, int dwTime)
 		{
-			bool CLBPlayBuzzerRet;
-			CLBPlayBuzzerRet = dllApi.CLBPlayBuzzer(dwType, dwHelz, dwTime);
-			return CLBPlayBuzzerRet;
+			return dllApi.CLBPlayBuzzer(dwType, dwHelz, dwTime);
 		}
 		public static bool CLBStopBuzzer()
 		{
-			bool CLBStopBuzzerRet;
-			CLBStopBuzzerRet = dllApi.CLBStopBuzzer();
-			return CLBStopBuzzerRet;
+			return dllApi.CLBStopBuzzer();
 		}
 		public static bool CLBSetBuzzerVolume(int dwType, int dwBuzzerVolume)
 		{
-			bool CLBSetBuzzerVolumeRet;
-			CLBSetBuzzerVolumeRet = dllApi.CLBSetBuzzerVolume(dwType, dwBuzzerVolume);
-			return CLBSetBuzzerVolumeRet;
+			return dllApi.CLBSetBuzzerVolume(dwType, dwBuzzerVolume);
 		}
 		/// <summary>
 		/// The buzzer type selects which volume is read. The int result is the volume value from
@@ -346,99 +292,69 @@ namespace ClbSysVB
 		/// </summary>
 		public static int CLBGetBuzzerVolume(int dwType)
 		{
-			int CLBGetBuzzerVolumeRet;
-			CLBGetBuzzerVolumeRet = dllApi.CLBGetBuzzerVolume(dwType);
-			return CLBGetBuzzerVolumeRet;
+			return dllApi.CLBGetBuzzerVolume(dwType);
 		}
 		public static bool CLBSetBuzzerMute(int dwType, bool bMute)
 		{
-			bool CLBSetBuzzerMuteRet;
-			CLBSetBuzzerMuteRet = dllApi.CLBSetBuzzerMute(dwType, bMute);
-			return CLBSetBuzzerMuteRet;
+			return dllApi.CLBSetBuzzerMute(dwType, bMute);
 		}
 		public static bool CLBGetBuzzerMute(int dwType)
 		{
-			bool CLBGetBuzzerMuteRet;
-			CLBGetBuzzerMuteRet = dllApi.CLBGetBuzzerMute(dwType);
-			return CLBGetBuzzerMuteRet;
+			return dllApi.CLBGetBuzzerMute(dwType);
 		}
 		public static bool CLBSetCPUMode(int dwMode)
 		{
-			bool CLBSetCPUModeRet;
-			CLBSetCPUModeRet = dllApi.CLBSetCPUMode(dwMode);
-			return CLBSetCPUModeRet;
+			return dllApi.CLBSetCPUMode(dwMode);
 		}
 		public static bool CLBGetCPUMode(ref int pdwMode)
 		{
-			bool CLBGetCPUModeRet;
-			CLBGetCPUModeRet = dllApi.CLBGetCPUMode(ref pdwMode);
-			return CLBGetCPUModeRet;
+			return dllApi.CLBGetCPUMode(ref pdwMode);
 		}
 		/// <summary>
 		/// The caller must supply an array long enough for the native function to fill.
 		/// </summary>
 		public static bool CLBGetDeviceIDCode(char[] pdwDevID)
 		{
-			bool CLBGetDeviceIDCodeRet;
-			CLBGetDeviceIDCodeRet = dllApi.CLBGetDeviceIDCode(pdwDevID);
-			return CLBGetDeviceIDCodeRet;
+			return dllApi.CLBGetDeviceIDCode(pdwDevID);
 		}
 		/// <summary>
 		/// The ID is a 16-bit value returned through the caller's variable.
 		/// </summary>
 		public static bool CLBGetUserIDCode(ref short pdwUserID)
 		{
-			bool CLBGetUserIDCodeRet;
-			CLBGetUserIDCodeRet = dllApi.CLBGetUserIDCode(ref pdwUserID);
-			return CLBGetUserIDCodeRet;
+			return dllApi.CLBGetUserIDCode(ref pdwUserID);
 		}
 		public static bool CLBPlayVibrator(int dwType, int dwCount, int dwOnTime, int dwOffTime)
 		{
-			bool CLBPlayVibratorRet;
-			CLBPlayVibratorRet = dllApi.CLBPlayVibrator(dwType, dwCount, dwOnTime, dwOffTime);
-			return CLBPlayVibratorRet;
+			return dllApi.CLBPlayVibrator(dwType, dwCount, dwOnTime, dwOffTime);
 		}
 		public static bool CLBStopVibrator()
 		{
-			bool CLBStopVibratorRet;
-			CLBStopVibratorRet = dllApi.CLBStopVibrator();
-			return CLBStopVibratorRet;
+			return dllApi.CLBStopVibrator();
 		}
 		public static bool CLBSetVibratorMute(int dwType, bool bMute)
 		{
-			bool CLBSetVibratorMuteRet;
-			CLBSetVibratorMuteRet = dllApi.CLBSetVibratorMute(dwType, bMute);
-			return CLBSetVibratorMuteRet;
+			return dllApi.CLBSetVibratorMute(dwType, bMute);
 		}
 		public static bool CLBGetVibratorMute(int dwType)
 		{
-			bool CLBGetVibratorMuteRet;
-			CLBGetVibratorMuteRet = dllApi.CLBGetVibratorMute(dwType);
-			return CLBGetVibratorMuteRet;
+			return dllApi.CLBGetVibratorMute(dwType);
 		}
 		public static bool CLBSetKeyConversionExceptFnMode(int dwKeyID, int dwKeyCode)
 		{
-			bool CLBSetKeyConversionExceptFnModeRet;
-			CLBSetKeyConversionExceptFnModeRet = dllApi.CLBSetKeyConversionExceptFnMode(dwKeyID, dwKeyCode);
-			return CLBSetKeyConversionExceptFnModeRet;
+			return dllApi.CLBSetKeyConversionExceptFnMode(dwKeyID, dwKeyCode);
 		}
 		public static bool CLBGetKeyConversionExceptFnMode(int dwKeyID, ref int pdwKeyCode)
 		{
-			bool CLBGetKeyConversionExceptFnModeRet;
-			CLBGetKeyConversionExceptFnModeRet = dllApi.CLBGetKeyConversionExceptFnMode(dwKeyID, ref pdwKeyCode);
-			return CLBGetKeyConversionExceptFnModeRet;
+			return dllApi.CLBGetKeyConversionExceptFnMode(dwKeyID, ref pdwKeyCode);
 		}
 		public static bool CLBSetKeyConversionFnMode(int dwKeyID, int dwKeyCode)
 		{
-			bool CLBSetKeyConversionFnModeRet;
-			CLBSetKeyConversionFnModeRet = dllApi.CLBSetKeyConversionFnMode(dwKeyID, dwKeyCode);
-			return CLBSetKeyConversionFnModeRet;
+			return dllApi.CLBSetKeyConversionFnMode(dwKeyID, dwKeyCode);
 		}
 		public static bool CLBGetKeyConversionFnMode(int dwKeyID, ref int pdwKeyCode)
 		{
-			bool CLBGetKeyConversionFnModeRet;
-			CLBGetKeyConversionFnModeRet = dllApi.CLBGetKeyConversionFnMode(dwKeyID, ref pdwKeyCode);
-			return CLBGetKeyConversionFnModeRet;
+			return dllApi.CLBGetKeyConversionFnMode(dwKeyID, ref pdwKeyCode);
 		}
 		/// <summary>
 		/// The array is handed to the native function as is; the wrapper never checks its length or
@@ -446,9 +362,7 @@ namespace ClbSysVB
 		/// </summary>
 		public static bool CLBSetKeyRepeat(int[] pdwVirtualKeyCodes)
 		{
-			bool CLBSetKeyRepeatRet;
-			CLBSetKeyRepeatRet = dllApi.CLBSetKeyRepeat(pdwVirtualKeyCodes);
-			return CLBSetKeyRepeatRet;
+			return dllApi.CLBSetKeyRepeat(pdwVirtualKeyCodes);
 		}
 		/// <summary>
 		/// The caller allocates the array, and the native function fills it in place because int
@@ -456,76 +370,56 @@ namespace ClbSysVB
 		/// </summary>
 		public static bool CLBGetKeyRepeat(int[] pdwVirtualKeyCodes)
 		{
-			bool CLBGetKeyRepeatRet;
-			CLBGetKeyRepeatRet = dllApi.CLBGetKeyRepeat(pdwVirtualKeyCodes);
-			return CLBGetKeyRepeatRet;
+			return dllApi.CLBGetKeyRepeat(pdwVirtualKeyCodes);
 		}
 		public static bool CLBSetKeyRepeatFalsehood(int[] pdwVirtualKeyCodes)
 		{
-			bool CLBSetKeyRepeatFalsehoodRet;
-			CLBSetKeyRepeatFalsehoodRet = dllApi.CLBSetKeyRepeatFalsehood(pdwVirtualKeyCodes);
-			return CLBSetKeyRepeatFalsehoodRet;
+			return dllApi.CLBSetKeyRepeatFalsehood(pdwVirtualKeyCodes);
 		}
 		public static bool CLBGetKeyRepeatFalsehood(int[] pdwVirtualKeyCodes)
 		{
-			bool CLBGetKeyRepeatFalsehoodRet;
-			CLBGetKeyRepeatFalsehoodRet = dllApi.CLBGetKeyRepeatFalsehood(pdwVirtualKeyCodes);
-			return CLBGetKeyRepeatFalsehoodRet;
+			return dllApi.CLBGetKeyRepeatFalsehood(pdwVirtualKeyCodes);
 		}
 		/// <summary>
 		/// The public signature takes the key ID as int while the native import takes short. The
-		/// narrowing is done here, so callers never see the short type.
+		/// narrowing is done here, so callers never narrow the key ID themselves.
 		/// </summary>
 		public static bool CLBSetKeyConversionTurningOver(short wMode, int dwKeyID, int[] pdwCodes)
 		{
-			bool CLBSetKeyConversionTurningOverRet;
 			// The cast is checked, so a key ID outside -32768..32767 throws OverflowException
 			// before the native call runs. For example, 40000 throws, while 300 passes through as
 			// the short 300. Callers pass an int here, but the native entry point takes a 16-bit
 			// key ID.
-			CLBSetKeyConversionTurningOverRet = dllApi.CLBSetKeyConversionTurningOver(wMode, checked((short)dwKeyID), pdwCodes);
-			return CLBSetKeyConversionTurningOverRet;
+			return dllApi.CLBSetKeyConversionTurningOver(wMode, checked((short)dwKeyID), pdwCodes);
 		}
 		public static bool CLBGetKeyConversionTurningOver(short wMode, int dwKeyID, int[] pdwCodes)
 		{
-			bool CLBGetKeyConversionTurningOverRet;
 			// The same checked narrowing applies as in the setter: an out-of-range key ID throws
 			// OverflowException instead of silently wrapping to a different key.
-			CLBGetKeyConversionTurningOverRet = dllApi.CLBGetKeyConversionTurningOver(wMode, checked((short)dwKeyID), pdwCodes);
-			return CLBGetKeyConversionTurningOverRet;
+			return dllApi.CLBGetKeyConversionTurningOver(wMode, checked((short)dwKeyID), pdwCodes);
 		}
 		public static bool CLBSetKeyNotRepeat(bool bNot)
 		{
-			bool CLBSetKeyNotRepeatRet;
-			CLBSetKeyNotRepeatRet = dllApi.CLBSetKeyNotRepeat(bNot);
-			return CLBSetKeyNotRepeatRet;
+			return dllApi.CLBSetKeyNotRepeat(bNot);
 		}
 		public static bool CLBGetKeyNotRepeat()
 		{
-			bool CLBGetKeyNotRepeatRet;
-			CLBGetKeyNotRepeatRet = dllApi.CLBGetKeyNotRepeat();
-			return CLBGetKeyNotRepeatRet;
+			return dllApi.CLBGetKeyNotRepeat();
 		}
 		public static bool CLBSetKeyInputDisableEx(int dwDisableBits)
 		{
-			bool CLBSetKeyInputDisableExRet;
-			CLBSetKeyInputDisableExRet = dllApi.CLBSetKeyInputDisableEx(dwDisableBits);
-			return CLBSetKeyInputDisableExRet;
+			return dllApi.CLBSetKeyInputDisableEx(dwDisableBits);
 		}
 		/// <summary>
 		/// This returns the current disable bits directly as an int, not a success flag.
 		/// </summary>
 		public static int CLBGetKeyInputDisableEx()
 		{
-			int CLBGetKeyInputDisableExRet;
-			CLBGetKeyInputDisableExRet = dllApi.CLBGetKeyInputDisableEx();
-			return CLBGetKeyInputDisableExRet;
+			return dllApi.CLBGetKeyInputDisableEx();
 		}
 		public static bool CLBSetVirtualOffMode(int dwVirtualOffMode)
 		{
-			bool CLBSetVirtualOffModeRet;
-			CLBSetVirtualOffModeRet = dllApi.CLBSetVirtualOffMode(dwVirtualOffMode);
-			return CLBSetVirtualOffModeRet;
+			return dllApi.CLBSetVirtualOffMode(dwVirtualOffMode);
 		}
 		/// <summary>
 		/// The current mode is written into the caller's variable; the bool reports whether the
@@ -533,9 +427,7 @@ namespace ClbSysVB
 		/// </summary>
 		public static bool CLBGetVirtualOffMode(ref int pdwVirtualOffMode)
 		{
-			bool CLBGetVirtualOffModeRet;
-			CLBGetVirtualOffModeRet = dllApi.CLBGetVirtualOffMode(ref pdwVirtualOffMode);
-			return CLBGetVirtualOffModeRet;
+			return dllApi.CLBGetVirtualOffMode(ref pdwVirtualOffMode);
 		}
         /// <summary>
         /// Nothing is returned, so a failure to switch the display off or on is not visible to

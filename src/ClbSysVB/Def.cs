@@ -63,7 +63,7 @@ namespace ClbSysVB
 		public const int MAX_BUZZER_FREQ = 8192;
 		public const int CLB_CPUMODE_LOW = 85;
 		public const int CLB_CPUMODE_HIGH = 272;
-		public const int INFINIT = -1;
+		public const int INFINITE = -1;
 		public const int CLB_VIBRATOR_DEFAULT = 0;
 		public const int MAX_VIBRATOR_MAXCOUNT = 20;
 		public const int MAX_VIBRATOR_MAXONTIME = 16000;

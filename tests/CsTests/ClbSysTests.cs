@@ -97,8 +97,8 @@ public class ClbSysTests
     {
         uint normal = 0, fn = 0;
         uint[] repeat = new uint[CsDef.KEY_REPEAT_NUMBEROFENTRY], falsehood = new uint[CsDef.KEY_REPEATFALSEHOOD_NUMBEROFENTRY];
-        uint[] kana = new uint[CsDef.KEY_CONVERSION_NUMBEROFENTRY_TURNINGOVERELEMENT], abc = new uint[20];
-        uint[] setRepeat = new uint[16], setKana = new uint[20];
+        uint[] kana = new uint[CsDef.KEY_CONVERSION_NUMBEROFENTRY_TURNINGOVERELEMENT], abc = new uint[CsDef.KEY_CONVERSION_NUMBEROFENTRY_TURNINGOVERELEMENT];
+        uint[] setRepeat = new uint[CsDef.KEY_REPEAT_NUMBEROFENTRY], setKana = new uint[CsDef.KEY_CONVERSION_NUMBEROFENTRY_TURNINGOVERELEMENT];
         setRepeat[0] = 0x25; setRepeat[15] = 0x28; setKana[0] = 0xB1; setKana[19] = 0xB5;
         Assert.True(CsApi.CLBSetKeyConversionExceptFnMode(CsDef.KEY_ID_F2, 0x71));
         Assert.True(CsApi.CLBSetKeyConversionFnMode(CsDef.KEY_ID_F2, 0x7B));
@@ -112,7 +112,7 @@ public class ClbSysTests
         Assert.True(CsApi.CLBGetKeyConversionTurningOver(CsDef.KEY_CONVERSION_MODE_KANA, CsDef.KEY_ID_3, kana));
         Assert.True(CsApi.CLBGetKeyConversionTurningOver(CsDef.KEY_CONVERSION_MODE_SMALLALPHA, CsDef.KEY_ID_3, abc));
         Assert.Equal(setKana, kana);
-        Assert.Equal(new uint[20], abc);
+        Assert.Equal(new uint[CsDef.KEY_CONVERSION_NUMBEROFENTRY_TURNINGOVERELEMENT], abc);
         Assert.True(CsApi.CLBSetKeyNotRepeat(true));
         Assert.True(CsApi.CLBGetKeyNotRepeat());
         Assert.True(CsApi.CLBSetKeyInputDisableEx(CsDef.KEY_DISABLE_ALL));
@@ -183,7 +183,7 @@ public class ClbSysTests
             Assert.True(VbApi.CLBSetIndicator(VbDef.CLB_LED_RED, VbDef.CLB_LED_MAXTIME, 100, 900));
             Assert.True(VbApi.CLBPlayBuzzer(VbDef.B_USERDEF, VbDef.MIN_BUZZER_FREQ, 80));
             Assert.True(VbApi.CLBStopBuzzer());
-            Assert.True(VbApi.CLBPlayVibrator(VbDef.CLB_VIBRATOR_DEFAULT, VbDef.INFINIT, 16000, 1000));
+            Assert.True(VbApi.CLBPlayVibrator(VbDef.CLB_VIBRATOR_DEFAULT, VbDef.INFINITE, 16000, 1000));
             Assert.True(VbApi.CLBStopVibrator());
         });
         Assert.Contains("indicator mode 1 time 1800000 on 100 off 900", world);
@@ -205,7 +205,7 @@ public class ClbSysTests
     {
         int normal = 0, fn = 0;
         int[] repeat = new int[VbDef.KEY_REPEAT_NUMBEROFENTRY], falsehood = new int[VbDef.KEY_REPEATFALSEHOOD_NUMBEROFENTRY];
-        int[] abc = new int[VbDef.KEY_CONVERSION_NUMBEROFENTRY_TURNINGOVERELEMENT], setAbc = new int[20], setRepeat = new int[16];
+        int[] abc = new int[VbDef.KEY_CONVERSION_NUMBEROFENTRY_TURNINGOVERELEMENT], setAbc = new int[VbDef.KEY_CONVERSION_NUMBEROFENTRY_TURNINGOVERELEMENT], setRepeat = new int[VbDef.KEY_REPEAT_NUMBEROFENTRY];
         setRepeat[3] = 0x26; setAbc[0] = 0x41; setAbc[19] = 0x5A;
         Assert.True(VbApi.CLBSetKeyConversionExceptFnMode(VbDef.KEY_ID_CLEAR, 0x08) && VbApi.CLBSetKeyConversionFnMode(VbDef.KEY_ID_CLEAR, 0x1B));
         Assert.True(VbApi.CLBGetKeyConversionExceptFnMode(VbDef.KEY_ID_CLEAR, ref normal) && VbApi.CLBGetKeyConversionFnMode(VbDef.KEY_ID_CLEAR, ref fn));

@@ -75,15 +75,15 @@ namespace CalibCs
 			/// <summary>
 			/// These input-change values count up from 0 and are not bit flags, so do not OR them.
 			/// </summary>
-			public const uint CLB_BUTTON_LOCK_NUM   = ((uint)1) ;// [数]ロック
-			public const uint CLB_BUTTON_LOCK_HIRA  = ((uint)2) ;// [ひら]ロック
-			public const uint CLB_BUTTON_LOCK_KANA  = ((uint)3) ;// [カナ]ロック
-			public const uint CLB_BUTTON_LOCK_ALPHA = ((uint)4) ;// [abc]ロック
-			public const uint CLB_BUTTON_LOCK_ALPHAS= ((uint)5) ;// [ABC]ロック
-			public const uint CLB_BUTTON_HIRA       = ((uint)6) ;// [ひら]ボタン
-			public const uint CLB_BUTTON_KANA       = ((uint)7) ;// [カナ]ボタン
-			public const uint CLB_BUTTON_ALPHA      = ((uint)8) ;// [abc]ボタン
-			public const uint CLB_BUTTON_ALPHAS     = ((uint)9) ;// [ABC]ボタン
+			public const uint CLB_BUTTON_LOCK_NUM   = 1 ;// [数]ロック
+			public const uint CLB_BUTTON_LOCK_HIRA  = 2 ;// [ひら]ロック
+			public const uint CLB_BUTTON_LOCK_KANA  = 3 ;// [カナ]ロック
+			public const uint CLB_BUTTON_LOCK_ALPHA = 4 ;// [abc]ロック
+			public const uint CLB_BUTTON_LOCK_ALPHAS= 5 ;// [ABC]ロック
+			public const uint CLB_BUTTON_HIRA       = 6 ;// [ひら]ボタン
+			public const uint CLB_BUTTON_KANA       = 7 ;// [カナ]ボタン
+			public const uint CLB_BUTTON_ALPHA      = 8 ;// [abc]ボタン
+			public const uint CLB_BUTTON_ALPHAS     = 9 ;// [ABC]ボタン
 
 			// CLBPlayBuzzer/CLBSetBuzzerVolume/CLBGetBuzzerVolume
 			// ブザー種別
@@ -122,7 +122,7 @@ namespace CalibCs
 			public const uint CLB_CPUMODE_HIGH =  0x110 ;// 高速パフォーマンス
 
 			// CLBPlayVibrator/CLBSetVibratorVolume/CLBGetVibratorVolume
-			public const uint INFINITE         =  0xFFFFFFFF ;  ///< 無限再生/送信
+			public const uint INFINITE         =  0xFFFFFFFF ;  // 無限再生/送信
 
 			/// <summary>
 			/// 0 doubles as the "get default" type for the vibrator calls.
@@ -617,8 +617,8 @@ namespace CalibCs
 				bool bRt = false;
 				try{
 					// The char[] is passed as a buffer with no length argument. The caller must
-					// allocate it large enough for whatever the driver writes. A C# char is 2
-					// bytes.
+					// allocate it large enough for whatever the driver writes, one ANSI byte per
+					// char.
 					bRt = dllApi.CLBGetDeviceIDCode(pdwDevID);
 				}catch(Exception e3){
 					MessageBox.Show("Info CLBGetDeviceIDCode() \n DirectClb.dll Nothing",e3.Message);
