@@ -53,17 +53,15 @@ Public Class Api
     ''' BTLib_SetLocalInfo
     ''' Set local device information
     ''' </summary>
-    ''' <param name="LocalInfo" type="Out(BTST_LOCALINFO)" length="" >Local device information.</param>
+    ''' <param name="LocalInfo" type="In(BTST_LOCALINFO)" length="" >Local device information.</param>
     ''' <returns>0 - Success
     '''          -1 - Fail (other ErrorCode)</returns>
     Public Shared Function BTLib_SetLocalInfo(ByVal LocalInfo As BTST_LOCALINFO) As Int32
         Dim ByteBuf(LocalInfo.length - 1) As Byte
-        Dim Ret As Int32
         ' The settings are serialized before the call. The native side receives the full
         ' fixed-size record, padding zeros included.
         inCall.LocalInfoToByteBuf(LocalInfo, ByteBuf)
-        Ret = dllApi.BTLib_SetLocalInfo(ByteBuf)
-        BTLib_SetLocalInfo = Ret
+        BTLib_SetLocalInfo = dllApi.BTLib_SetLocalInfo(ByteBuf)
     End Function
 
     ''' <summary> 
@@ -153,12 +151,10 @@ Public Class Api
     Public Shared Overloads Function BTLib_SelectDevice(ByVal DeviceInfo As BTST_DEVICEINFO, _
                                ByVal PortName As String) As Int32
         Dim ByteBuf(DeviceInfo.length - 1) As Byte
-        Dim Ret As Int32
 
         ' Only the serialized record is sent. PortName goes out as an ANSI string.
         inCall.DeviceInfoToByteBuf(DeviceInfo, ByteBuf)
-        Ret = dllApi.BTLib_SelectDevice(ByteBuf, PortName)
-        BTLib_SelectDevice = Ret
+        BTLib_SelectDevice = dllApi.BTLib_SelectDevice(ByteBuf, PortName)
     End Function
 
     ''' <summary> 
@@ -213,11 +209,9 @@ Public Class Api
     Public Shared Overloads Function BTLib_TrustDevice(ByVal DeviceInfo As BTST_DEVICEINFO, _
                                ByVal PortName As String) As Int32
         Dim ByteBuf(DeviceInfo.length - 1) As Byte
-        Dim Ret As Int32
 
         inCall.DeviceInfoToByteBuf(DeviceInfo, ByteBuf)
-        Ret = dllApi.BTLib_TrustDevice(ByteBuf, PortName)
-        BTLib_TrustDevice = Ret
+        BTLib_TrustDevice = dllApi.BTLib_TrustDevice(ByteBuf, PortName)
     End Function
 
     ''' <summary> 
@@ -282,11 +276,9 @@ Public Class Api
     '''          -1 - Fail (other ErrorCode)</returns>
     Public Shared Function BTLib_RegisterDeviceInfo(ByVal DeviceInfo As BTST_DEVICEINFO) As Int32
         Dim ByteBuf(DeviceInfo.length - 1) As Byte
-        Dim Ret As Int32
         inCall.DeviceInfoToByteBuf(DeviceInfo, ByteBuf)
         ' The record is serialized in full before the call.
-        Ret = dllApi.BTLib_RegisterDeviceInfo(ByteBuf)
-        BTLib_RegisterDeviceInfo = Ret
+        BTLib_RegisterDeviceInfo = dllApi.BTLib_RegisterDeviceInfo(ByteBuf)
     End Function
 
     ''' <summary> 
@@ -294,7 +286,7 @@ Public Class Api
     ''' Search information of specific Bluetooth enabled devices saved database.
     ''' </summary>
     ''' <param name="DeviceInfo" type="" length="" >Information of devices.</param>
-    ''' <param name="DevieNumber" type="" length="" >Number of devices.</param>
+    ''' <param name="DeviceNumber" type="" length="" >Number of devices.</param>
     ''' <param name="SearchKey" type="In(String)" length="" >Search key.</param>
     ''' <returns>0 - Success
     '''          -1 - Fail (other ErrorCode)</returns>
@@ -327,15 +319,15 @@ Public Class Api
     ''' Search information of specific Bluetooth enabled devices saved database.
     ''' </summary>
     ''' <param name="NullPtr" type="In(Nothing)" length="" ></param>
-    ''' <param name="DevieNumber" type="" length="" >Number of devices.</param>
+    ''' <param name="DeviceNumber" type="" length="" >Number of devices.</param>
     ''' <param name="SearchKey" type="In(String)" length="" >Search key.</param>
     ''' <returns>0 - Success
     '''          -1 - Fail (other ErrorCode)</returns>
     Public Shared Overloads Function BTLib_SearchDeviceInfo(ByVal NullPtr As IntPtr, _
                                    ByRef DeviceNumber As Int32, _
                                    ByVal SearchKey As String) As Int32
-        ' Both the record buffer and the search key are replaced by IntPtr values passed through
-        ' unchanged. DeviceNumber still comes back through ByRef.
+        ' The record buffer is replaced by an IntPtr passed through unchanged; SearchKey goes out
+        ' as ANSI. DeviceNumber still comes back through ByRef.
         BTLib_SearchDeviceInfo = dllApi.BTLib_SearchDeviceInfo(NullPtr, DeviceNumber, SearchKey)
     End Function
 
@@ -344,7 +336,7 @@ Public Class Api
     ''' Search information of specific Bluetooth enabled devices saved database.
     ''' </summary>
     ''' <param name="DeviceInfo" type="" length="" >Information of devices.</param>
-    ''' <param name="DevieNumber" type="" length="" >Number of devices.</param>
+    ''' <param name="DeviceNumber" type="" length="" >Number of devices.</param>
     ''' <param name="NullPtr" type="In(Nothing)" length="" ></param>
     ''' <returns>0 - Success
     '''          -1 - Fail (other ErrorCode)</returns>
@@ -399,10 +391,8 @@ Public Class Api
     '''          -1 - Fail (other ErrorCode)</returns>
     Public Shared Function BTLib_DeleteDeviceInfo(ByVal DeviceInfo As BTST_DEVICEINFO) As Int32
         Dim ByteBuf(DeviceInfo.length - 1) As Byte
-        Dim Ret As Int32
         inCall.DeviceInfoToByteBuf(DeviceInfo, ByteBuf)
-        Ret = dllApi.BTLib_DeleteDeviceInfo(ByteBuf)
-        BTLib_DeleteDeviceInfo = Ret
+        BTLib_DeleteDeviceInfo = dllApi.BTLib_DeleteDeviceInfo(ByteBuf)
     End Function
 
     ''' <summary> 
@@ -440,10 +430,8 @@ Public Class Api
     Public Shared Overloads Function BTLib_SetDefaultDevice(ByVal DeviceInfo As BTST_DEVICEINFO, _
                                    ByVal PortName As String) As Int32
         Dim ByteBuf(DeviceInfo.length - 1) As Byte
-        Dim Ret As Int32
         inCall.DeviceInfoToByteBuf(DeviceInfo, ByteBuf)
-        Ret = dllApi.BTLib_SetDefaultDevice(ByteBuf, PortName)
-        BTLib_SetDefaultDevice = Ret
+        BTLib_SetDefaultDevice = dllApi.BTLib_SetDefaultDevice(ByteBuf, PortName)
     End Function
 
     ''' <summary> 

@@ -108,19 +108,19 @@ namespace CalibCs
 			public const int BTCOD_MINOR_UNCLASSIFIED = 0x00;
 
 			// BTLocalInfo LocalMinorClass
-			// BTTR_MAJOR_COMPUTER
+			// BTCOD_MAJOR_COMPUTER
 			public const int BTCOD_COMPUTER_DESKTOP = 0x01;
 			public const int BTCOD_COMPUTER_SERVER = 0x02;
 			public const int BTCOD_COMPUTER_LAPTOP = 0x03;
 			public const int BTCOD_COMPUTER_HANDHELD = 0x04;
 			public const int BTCOD_COMPUTER_PALM = 0x05;
 
-			// BTTR_MAJOR_PHONE
+			// BTCOD_MAJOR_PHONE
 			public const int BTCOD_PHONE_CELLULAR = 0x01;
 			public const int BTCOD_PHONE_CORDLESS = 0x02;
 			public const int BTCOD_PHONE_SMART = 0x03;
 			public const int BTCOD_PHONE_MODEM = 0x04;
-			// BTTR_MAJOR_LAN_ACCESS_POINT
+			// BTCOD_MAJOR_LAN_ACCESS_POINT
 			public const int BTCOD_LAP_FULLY_AVAILABLE = 0x00;
 			/// <summary>
 			/// LAN access usage values step by 0x08, from 0x00 through 0x38, so they occupy bits 3
@@ -133,7 +133,7 @@ namespace CalibCs
 			public const int BTCOD_LAP_USAGE_5 = 0x28;
 			public const int BTCOD_LAP_USAGE_6 = 0x30;
 			public const int BTCOD_LAP_NOT_AVAILABLE = 0x38;
-			// BTTR_MAJOR_AUDIO
+			// BTCOD_MAJOR_AUDIO
 			public const int BTCOD_AUDIO_HEADSET_PROFILE = 0x01;
 			public const int BTCOD_AUDIO_HANDS_FREE = 0x02;
 			public const int BTCOD_AUDIO_RESERVED1 = 0x03;
@@ -152,7 +152,7 @@ namespace CalibCs
 			public const int BTCOD_AUDIO_VIDEO_CONFERENCING = 0x10;
 			public const int BTCOD_AUDIO_RESERVED = 0x11;
 			public const int BTCOD_AUDIO_GAMING_TOY = 0x12;
-			// BTTR_MAJOR_PERIPHERAL
+			// BTCOD_MAJOR_PERIPHERAL
 			public const int BTCOD_PP_KEYBOARD = 0x10;
 			public const int BTCOD_PP_POINTING_DEVICE = 0x20;
 			public const int BTCOD_PP_COMBO_DEVICE = 0x30;
@@ -162,7 +162,7 @@ namespace CalibCs
 			public const int BTCOD_PP_GAMEPAD = 0x02;
 			public const int BTCOD_PP_REMOTE_CONTROL = 0x03;
 			public const int BTCOD_PP_SENSING_DEVICE = 0x04;
-			// BTTR_MAJOR_IMAGING
+			// BTCOD_MAJOR_IMAGING
 			public const int BTCOD_IMAGING_RESERVED1 = 0x01;
 			public const int BTCOD_IMAGING_RESERVED2 = 0x02;
 			public const int BTCOD_IMAGING_DISPLAY = 0x04;
@@ -227,7 +227,7 @@ namespace CalibCs
 			public const int BTUUID_PRINTING_STATUS = 0x1123;
 			public const int BTUUID_HUMAN_INTERFACE_DEVICE_SERVICE = 0x1124;
 			public const int BTUUID_HARDCOPY_CABLE_REPLACEMENT = 0x1125;
-			public const int BTUUID_CHR_PRINT = 0x1126;
+			public const int BTUUID_HCR_PRINT = 0x1126;
 			public const int BTUUID_HCR_SCAN = 0x1127;
 			public const int BTUUID_COMMON_ISDN_ACCESS = 0x1128;
 			public const int BTUUID_VIDEO_CONFERENCING_GW = 0x1129;
@@ -282,12 +282,12 @@ namespace CalibCs
 			public const int BTERR_CONNECTION_CLOSED = 18;
 			public const int BTERR_BUFFER_TOO_SMALL = 19;
 			public const int BTERR_END_OF_LIST = 20;
-			public const int BTERR_ALREADY_EXISTST = 21;
+			public const int BTERR_ALREADY_EXISTS = 21;
 			public const int BTERR_NOT_FOUND = 22;
 			public const int BTERR_OVERFLOW = 23;
 			public const int BTERR_TIMEOUT = 24;
 			public const int BTERR_NOT_IMPLEMENTED = 25;
-			public const int BTERR_NO_RESOURCBTES = 26;
+			public const int BTERR_NO_RESOURCES = 26;
 			public const int BTERR_INVALID_CONNECTION = 27;
 			public const int BTERR_UNINITIALIZED = 28;
 			public const int BTERR_UNLOADING = 29;
@@ -373,8 +373,8 @@ namespace CalibCs
 
 		/// <summary>
 		/// Each wrapper forwards to the native library and returns its result code. If the call or
-		/// the conversion throws, the exception text is shown in a message box and the initial 0 is
-		/// returned instead.
+		/// the conversion throws, the exception text is shown in a message box and the code held so
+		/// far is returned: 0 if the call itself threw, BTERR_FAILED from BTLib_GetDeviceInfo.
 		/// </summary>
 		public class Api
 		{
@@ -879,13 +879,13 @@ namespace CalibCs
 					// Each char is stored as a 2-byte unit, low byte first; 'A' (0x0041) becomes
 					// 0x41, 0x00.
 					ByteBuf[BufferPointer++] = (Byte)LocalInfo.LocalName[i];
-					ByteBuf[BufferPointer++] = (Byte)( (UInt16)LocalInfo.LocalName[i] >> 8 );
+					ByteBuf[BufferPointer++] = (Byte)( LocalInfo.LocalName[i] >> 8 );
 				}
 
 				for ( i = 0; i < Def.BTDEF_ADDRESS_LENGTH; i++ )
 				{
 					ByteBuf[BufferPointer++] = (Byte)LocalInfo.LocalAddress[i];
-					ByteBuf[BufferPointer++] = (Byte)( (UInt16)LocalInfo.LocalAddress[i] >> 8 );
+					ByteBuf[BufferPointer++] = (Byte)( LocalInfo.LocalAddress[i] >> 8 );
 				}
 
 				//Int32
@@ -945,15 +945,15 @@ namespace CalibCs
 				for ( i = 0; i < Def.BTDEF_NAME_LENGTH; i++ )
 				{
 					// Rebuilds each char from low byte then high byte, so 0x41, 0x00 gives 'A'.
-					TempUInt16 = (UInt16)ByteBuf[BufferPointer++];
-					TempUInt16 += (UInt16)( (UInt16)ByteBuf[BufferPointer++] << 8 );
+					TempUInt16 = ByteBuf[BufferPointer++];
+					TempUInt16 += (UInt16)( ByteBuf[BufferPointer++] << 8 );
 					LocalInfo.LocalName[i] = (Char)TempUInt16;
 				}
 
 				for ( i = 0; i < Def.BTDEF_ADDRESS_LENGTH; i++ )
 				{
-					TempUInt16 = (UInt16)ByteBuf[BufferPointer++];
-					TempUInt16 += (UInt16)( (UInt16)ByteBuf[BufferPointer++] << 8 );
+					TempUInt16 = ByteBuf[BufferPointer++];
+					TempUInt16 += (UInt16)( ByteBuf[BufferPointer++] << 8 );
 					LocalInfo.LocalAddress[i] = (Char)TempUInt16;
 				}
 
@@ -1012,13 +1012,13 @@ namespace CalibCs
 				for ( i = 0; i < Def.BTDEF_NAME_LENGTH; i++ )
 				{
 					ByteBuf[BufferPointer++] = (Byte)DeviceInfo.DeviceName[i];
-					ByteBuf[BufferPointer++] = (Byte)( (UInt16)DeviceInfo.DeviceName[i] >> 8 );
+					ByteBuf[BufferPointer++] = (Byte)( DeviceInfo.DeviceName[i] >> 8 );
 				}
 
 				for ( i = 0; i < Def.BTDEF_ADDRESS_LENGTH; i++ )
 				{
 					ByteBuf[BufferPointer++] = (Byte)DeviceInfo.DeviceAddress[i];
-					ByteBuf[BufferPointer++] = (Byte)( (UInt16)DeviceInfo.DeviceAddress[i] >> 8 );
+					ByteBuf[BufferPointer++] = (Byte)( DeviceInfo.DeviceAddress[i] >> 8 );
 				}
 
 				//Int32
@@ -1064,15 +1064,15 @@ namespace CalibCs
 
 				for ( i = 0; i < Def.BTDEF_NAME_LENGTH; i++ )
 				{
-					TempUInt16 = (UInt16)ByteBuf[BufferPointer++];
-					TempUInt16 += (UInt16)( (UInt16)ByteBuf[BufferPointer++] << 8 );
+					TempUInt16 = ByteBuf[BufferPointer++];
+					TempUInt16 += (UInt16)( ByteBuf[BufferPointer++] << 8 );
 					DeviceInfo.DeviceName[i] = (Char)TempUInt16;
 				}
 
 				for ( i = 0; i < Def.BTDEF_ADDRESS_LENGTH; i++ )
 				{
-					TempUInt16 = (UInt16)ByteBuf[BufferPointer++];
-					TempUInt16 += (UInt16)( (UInt16)ByteBuf[BufferPointer++] << 8 );
+					TempUInt16 = ByteBuf[BufferPointer++];
+					TempUInt16 += (UInt16)( ByteBuf[BufferPointer++] << 8 );
 					DeviceInfo.DeviceAddress[i] = (Char)TempUInt16;
 				}
 
@@ -1137,7 +1137,7 @@ namespace CalibCs
 			[DllImport( "BTLib.dll" )]
 			public static extern Int32 BTLib_SelectDevice( Byte[] DeviceInfo, String PortName );
 			/// <summary>
-			/// Second entry point with the same native name, taking a pointer where the other takes
+			/// Second import of the same native entry point, taking a pointer where the other takes
 			/// a record buffer.
 			/// </summary>
 			[DllImport( "BTLib.dll" )]
