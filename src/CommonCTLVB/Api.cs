@@ -13,8 +13,7 @@ namespace CommonCTLVB
 		/// </summary>
 		public static int CTLMessageBox(IntPtr NullPtr, string lpText, string lpCaption, int uType)
 		{
-			int ret = dllApi.CTLMessageBox(NullPtr, ref lpText, ref lpCaption, uType);
-			return ret;
+			return dllApi.CTLMessageBox(NullPtr, ref lpText, ref lpCaption, uType);
 		}
 
 		/// <summary>
@@ -22,14 +21,12 @@ namespace CommonCTLVB
 		/// </summary>
 		public static int CTLMessageBox(int hWnd, string lpText, string lpCaption, int uType)	// for C++
 		{
-			int ret = dllApi.CTLMessageBox(hWnd, ref lpText, ref lpCaption, uType);
-			return ret;
+			return dllApi.CTLMessageBox(hWnd, ref lpText, ref lpCaption, uType);
 		}
 
 		public static bool CTLFileDialogControl(IntPtr NullPtr1, IntPtr NullPtr2, string pDefaultFolder, int dwOperateMode, ref string pReturnFilePath, string pMaskExtension)
 		{
-			bool ret = dllApi.CTLFileDialogControl(NullPtr1, NullPtr2, ref pDefaultFolder, dwOperateMode, ref pReturnFilePath, ref pMaskExtension);
-			return ret;
+			return dllApi.CTLFileDialogControl(NullPtr1, NullPtr2, ref pDefaultFolder, dwOperateMode, ref pReturnFilePath, ref pMaskExtension);
 		}
 
 		/// <summary>
@@ -37,8 +34,7 @@ namespace CommonCTLVB
 		/// </summary>
 		public static bool CTLFileDialogControl(IntPtr NullPtr1, IntPtr NullPtr2, string pDefaultFolder, int dwOperateMode, ref string pReturnFilePath, IntPtr NullPtr3)	// for IE or Shell
 		{
-			bool ret = dllApi.CTLFileDialogControl(NullPtr1, NullPtr2, ref pDefaultFolder, dwOperateMode, ref pReturnFilePath, NullPtr3);
-			return ret;
+			return dllApi.CTLFileDialogControl(NullPtr1, NullPtr2, ref pDefaultFolder, dwOperateMode, ref pReturnFilePath, NullPtr3);
 		}
 
 		/// <summary>

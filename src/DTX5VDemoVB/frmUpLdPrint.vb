@@ -41,7 +41,6 @@ Public Class frmUpLdPrint
         Dim dwExit As Integer
         Dim pi As ProcessInfo = Nothing
 
-        Dim dwOffset As Integer = 0
         Dim buffer(128) As Byte
 
         If pi Is Nothing Then
@@ -68,7 +67,7 @@ Public Class frmUpLdPrint
         CloseHandle(pi.hProcess)
 
         ' Return appropriate value
-        If dwOffset <> dwExit Then
+        If WAIT_OBJECT_0 <> dwExit Then
             Return False
         End If
 
@@ -395,7 +394,7 @@ Public Class frmUpLdPrint
             GoTo ExitFunc
         End If
 
-        ' The device is bound to "COM5", and CreateFile below opens "COM5:"; the two names must
+        ' The device is bound to "COM5", and CreateFile below opens strPort ("COM5:"); the two names must
         ' change together.
         retCode = BTLib_SelectDevice(stDevInfo(0), "COM5")
         If retCode <> 0 Then
@@ -417,7 +416,7 @@ Public Class frmUpLdPrint
 
         Me.Refresh()
         CTLDispWaitCursor()
-        hComm = CreateFile("COM5:", GENERIC_READ Or GENERIC_WRITE, _
+        hComm = CreateFile(strPort, GENERIC_READ Or GENERIC_WRITE, _
                             0, _
                             IntPtr.Zero, _
                             OPEN_EXISTING, _
