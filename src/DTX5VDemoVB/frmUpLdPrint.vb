@@ -394,8 +394,8 @@ Public Class frmUpLdPrint
             GoTo ExitFunc
         End If
 
-        ' The device is bound to "COM5", and CreateFile below opens strPort ("COM5:"); the two names must
-        ' change together.
+        ' The device is bound to "COM5", and CreateFile below opens strPort ("COM5:"); the two
+        ' names must change together.
         retCode = BTLib_SelectDevice(stDevInfo(0), "COM5")
         If retCode <> 0 Then
             CTLMessageBox(IntPtr.Zero, sERRMSG_BT_SELDEV, sNTFMSG_TITLE, CTL_M_OK)
